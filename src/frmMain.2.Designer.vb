@@ -1,0 +1,52 @@
+Partial Class frmMain
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents tabFlawCheck As System.Windows.Forms.TabControl
+    Friend WithEvents tabRainFlow As System.Windows.Forms.TabPage
+    Friend WithEvents tabFatigue As System.Windows.Forms.TabPage
+    Friend WithEvents fraLdData As System.Windows.Forms.GroupBox
+    Friend WithEvents cboUnitsLoad As System.Windows.Forms.ComboBox
+    Friend WithEvents cboTypeLoad As System.Windows.Forms.ComboBox
+    Friend WithEvents cmdLoadQYC As System.Windows.Forms.Button
+    Friend WithEvents chkLoadQYC As System.Windows.Forms.CheckBox
+    Public WithEvents cmdRainNew As System.Windows.Forms.Button
+    Public WithEvents cmdRainAppend As System.Windows.Forms.Button
+    Public WithEvents cmdRainOpenExist As System.Windows.Forms.Button
+    Public WithEvents lblRainFileName As System.Windows.Forms.Label
+    Public WithEvents Frame1 As System.Windows.Forms.GroupBox
+    Public WithEvents cmdRainSummary As System.Windows.Forms.Button
+    Public WithEvents fraRainChart As System.Windows.Forms.GroupBox
+    Public WithEvents txtRainBinRange As System.Windows.Forms.TextBox
+    Public WithEvents txtRainMnBin As System.Windows.Forms.TextBox
+    Public WithEvents cmdRainRefresh As System.Windows.Forms.Button
+    Public WithEvents txtRainYAxis As System.Windows.Forms.TextBox
+    Public WithEvents cboRainChart As System.Windows.Forms.ComboBox
+    Public WithEvents cmdRainChrtMoveNext As System.Windows.Forms.Button
+    Public WithEvents cmdRainChrtMovePrev As System.Windows.Forms.Button
+    Public WithEvents lblRainBinSz As System.Windows.Forms.Label
+    Public WithEvents lblRainBinRgUnits As System.Windows.Forms.Label
+    Public WithEvents lblRainMnBin As System.Windows.Forms.Label
+    Public WithEvents lblRainMnBinUnits As System.Windows.Forms.Label
+    Public WithEvents lblRainYAxis As System.Windows.Forms.Label
+    Public WithEvents lblRainSmallCyc As System.Windows.Forms.Label
+    Public WithEvents lblRainSmallCycle As System.Windows.Forms.Label
+    Public WithEvents lblRainNumCycles As System.Windows.Forms.Label
+    Public WithEvents lblRainTotCycs As System.Windows.Forms.Label
+    Public WithEvents cmdRainHelp As System.Windows.Forms.Button
+    Public WithEvents cmdRainPrintChart As System.Windows.Forms.Button
+    Public WithEvents cmdRainSave As System.Windows.Forms.Button
+    Public WithEvents cmdRainReset As System.Windows.Forms.Button
+    Public WithEvents cmdRainSaveChart As System.Windows.Forms.Button
+    Friend WithEvents chrtRainTab As C1.Win.C1Chart.C1Chart
+    Public WithEvents cmdFtgHelp As System.Windows.Forms.Button
+    Public WithEvents cmdFtgReset As System.Windows.Forms.Button
+    Public WithEvents cmdFtgPrintChrt As System.Windows.Forms.Button
+    Public WithEvents cmdFtgSaveChrt As System.Windows.Forms.Button
+    Public WithEvents cmdFtgSaveSN As System.Windows.Forms.Button
+    Friend WithEvents chrtRainflow3D As C1.Win.C1Chart3D.C1Chart3D
+    Friend WithEvents chrtFtgTab As C1.Win.C1Chart.C1Chart
+    Friend WithEvents tabFracture As System.Windows.Forms.TabPage
+    Public WithEvents cmdFracSaveChrt As System.Windows.Forms.Button
+    Public WithEvents cmdFracSave As System.Windows.Forms.Button
+    Public WithEvents cmdFracPrintChrt As System.Windows.Forms.Button
+End Class

@@ -1,0 +1,57 @@
+Partial Class frmProbabilistic
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents cboType_YSWM As System.Windows.Forms.ComboBox
+    Friend WithEvents lblUnitsMean_YSWM As System.Windows.Forms.Label
+    Friend WithEvents lblUnitsStdDev_YSWM As System.Windows.Forms.Label
+    Friend WithEvents lblUnitsYSWM As System.Windows.Forms.Label
+    Friend WithEvents lblMean_YSWM As System.Windows.Forms.Label
+    Friend WithEvents lblStdDev_YSWM As System.Windows.Forms.Label
+    Friend WithEvents txtMean_YSWM As System.Windows.Forms.TextBox
+    Friend WithEvents txtStdDev_YSWM As System.Windows.Forms.TextBox
+    Friend WithEvents txtYSWM As System.Windows.Forms.TextBox
+    Friend WithEvents fraParam_YSWM As System.Windows.Forms.GroupBox
+    Friend WithEvents radProb_YSWM As System.Windows.Forms.RadioButton
+    Friend WithEvents radDeter_YSWM As System.Windows.Forms.RadioButton
+    Friend WithEvents lblYSWM As System.Windows.Forms.Label
+    Friend WithEvents fraCTOD As System.Windows.Forms.GroupBox
+    Friend WithEvents chkPlot_CTOD As System.Windows.Forms.CheckBox
+    Friend WithEvents lblUnitsMean_CTOD As System.Windows.Forms.Label
+    Friend WithEvents lblUnitsStdDev_CTOD As System.Windows.Forms.Label
+    Friend WithEvents lblUnitsCTOD As System.Windows.Forms.Label
+    Friend WithEvents lblMean_CTOD As System.Windows.Forms.Label
+    Friend WithEvents lblStdDev_CTOD As System.Windows.Forms.Label
+    Friend WithEvents lblCTOD As System.Windows.Forms.Label
+    Friend WithEvents txtMean_CTOD As System.Windows.Forms.TextBox
+    Friend WithEvents txtStdDev_CTOD As System.Windows.Forms.TextBox
+    Friend WithEvents txtCTOD As System.Windows.Forms.TextBox
+    Friend WithEvents fraTypeCTOD As System.Windows.Forms.GroupBox
+    Friend WithEvents radProb_CTOD As System.Windows.Forms.RadioButton
+    Friend WithEvents radDeter_CTOD As System.Windows.Forms.RadioButton
+    Friend WithEvents cboType_CTOD As System.Windows.Forms.ComboBox
+    Friend WithEvents fraUTS As System.Windows.Forms.GroupBox
+    Friend WithEvents lblUTS As System.Windows.Forms.Label
+    Friend WithEvents chkPlot_UTS As System.Windows.Forms.CheckBox
+    Friend WithEvents cboType_UTS As System.Windows.Forms.ComboBox
+    Friend WithEvents lblMean_UTS As System.Windows.Forms.Label
+    Friend WithEvents lblStdDev_UTS As System.Windows.Forms.Label
+    Friend WithEvents txtMean_UTS As System.Windows.Forms.TextBox
+    Friend WithEvents txtStdDev_UTS As System.Windows.Forms.TextBox
+    Friend WithEvents txtUTS As System.Windows.Forms.TextBox
+    Friend WithEvents fraParam_UTS As System.Windows.Forms.GroupBox
+    Friend WithEvents radProb_UTS As System.Windows.Forms.RadioButton
+    Friend WithEvents radDeter_UTS As System.Windows.Forms.RadioButton
+    Friend WithEvents fraYS As System.Windows.Forms.GroupBox
+    Friend WithEvents chkPlot_YS As System.Windows.Forms.CheckBox
+    Friend WithEvents cboType_YS As System.Windows.Forms.ComboBox
+    Friend WithEvents lblUnitsMean_YS As System.Windows.Forms.Label
+    Friend WithEvents lblUnitsStdDev_YS As System.Windows.Forms.Label
+    Friend WithEvents lblUnitsYS As System.Windows.Forms.Label
+    Friend WithEvents lblMean_YS As System.Windows.Forms.Label
+    Friend WithEvents lblStdDev_YS As System.Windows.Forms.Label
+    Friend WithEvents txtMean_YS As System.Windows.Forms.TextBox
+    Friend WithEvents txtStdDev_YS As System.Windows.Forms.TextBox
+    Friend WithEvents txtYS As System.Windows.Forms.TextBox
+    Friend WithEvents fraParam_YS As System.Windows.Forms.GroupBox
+    Friend WithEvents radProb_YS As System.Windows.Forms.RadioButton
+End Class

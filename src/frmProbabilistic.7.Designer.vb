@@ -1,0 +1,57 @@
+Partial Class frmProbabilistic
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents chkPlotWeldW As System.Windows.Forms.CheckBox
+    Friend WithEvents cboType_WeldW As System.Windows.Forms.ComboBox
+    Friend WithEvents lblUnitsWeldW_L As System.Windows.Forms.Label
+    Friend WithEvents lblMean_WeldW As System.Windows.Forms.Label
+    Friend WithEvents lblStdDev_WeldW As System.Windows.Forms.Label
+    Friend WithEvents lblWeldW_L As System.Windows.Forms.Label
+    Friend WithEvents txtMean_WeldW As System.Windows.Forms.TextBox
+    Friend WithEvents txtStdDev_WeldW As System.Windows.Forms.TextBox
+    Friend WithEvents txtWeldW_L As System.Windows.Forms.TextBox
+    Friend WithEvents fraParam_WeldW As System.Windows.Forms.GroupBox
+    Friend WithEvents radProb_WeldW As System.Windows.Forms.RadioButton
+    Friend WithEvents radDeter_WeldW As System.Windows.Forms.RadioButton
+    Friend WithEvents lblUnitsMean_L As System.Windows.Forms.Label
+    Friend WithEvents lblUnitsStdDev_L As System.Windows.Forms.Label
+    Friend WithEvents lblUnitsMean_p As System.Windows.Forms.Label
+    Friend WithEvents lblUnitsStdDev_p As System.Windows.Forms.Label
+    Friend WithEvents lblUnitsMean_a As System.Windows.Forms.Label
+    Friend WithEvents lblUnitsStdDev_a As System.Windows.Forms.Label
+    Friend WithEvents fraCycLds As System.Windows.Forms.GroupBox
+    Friend WithEvents fraSpm As System.Windows.Forms.GroupBox
+    Friend WithEvents radSpmWeibull As System.Windows.Forms.RadioButton
+    Friend WithEvents radSpmFile As System.Windows.Forms.RadioButton
+    Friend WithEvents txtSpmFile As System.Windows.Forms.TextBox
+    Friend WithEvents cmdSpmBrowse As System.Windows.Forms.Button
+    Friend WithEvents lblSpmScale As System.Windows.Forms.Label
+    Friend WithEvents txtSpmScale As System.Windows.Forms.TextBox
+    Friend WithEvents txtSpmShape As System.Windows.Forms.TextBox
+    Friend WithEvents lblSpmShape As System.Windows.Forms.Label
+    Friend WithEvents lblSpmBins As System.Windows.Forms.Label
+    Friend WithEvents txtSpmBins As System.Windows.Forms.TextBox
+    Friend WithEvents fraMaxLds As System.Windows.Forms.GroupBox
+    Friend WithEvents chkPlotSecMem As System.Windows.Forms.CheckBox
+    Friend WithEvents chkPlotPriMem As System.Windows.Forms.CheckBox
+    Friend WithEvents lblUnitsSecMem As System.Windows.Forms.Label
+    Friend WithEvents lblUnitsPriMem As System.Windows.Forms.Label
+    Friend WithEvents lblSecMem As System.Windows.Forms.Label
+    Friend WithEvents txtSecMem As System.Windows.Forms.TextBox
+    Friend WithEvents lblPriMem As System.Windows.Forms.Label
+    Friend WithEvents lblStdDevSecMem As System.Windows.Forms.Label
+    Friend WithEvents txtPriMem As System.Windows.Forms.TextBox
+    Friend WithEvents txtStdDevSecMem As System.Windows.Forms.TextBox
+    Friend WithEvents lblMeanSecMem As System.Windows.Forms.Label
+    Friend WithEvents txtMeanSecMem As System.Windows.Forms.TextBox
+    Friend WithEvents cboTypeSecMem As System.Windows.Forms.ComboBox
+    Friend WithEvents fraParamSecMem As System.Windows.Forms.GroupBox
+    Friend WithEvents radProb_SecMem As System.Windows.Forms.RadioButton
+    Friend WithEvents radDeter_SecMem As System.Windows.Forms.RadioButton
+    Friend WithEvents fraParmPriMem As System.Windows.Forms.GroupBox
+    Friend WithEvents radProb_PriMem As System.Windows.Forms.RadioButton
+    Friend WithEvents radDeter_PriMem As System.Windows.Forms.RadioButton
+    Friend WithEvents lblMean_PriMem As System.Windows.Forms.Label
+    Friend WithEvents lblStdDevPriMem As System.Windows.Forms.Label
+    Friend WithEvents cboTypePriMem As System.Windows.Forms.ComboBox
+End Class

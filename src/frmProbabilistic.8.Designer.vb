@@ -1,0 +1,56 @@
+Partial Class frmProbabilistic
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents txtMean_PriMem As System.Windows.Forms.TextBox
+    Friend WithEvents txtStdDevPriMem As System.Windows.Forms.TextBox
+    Friend WithEvents chkPlotSpm As System.Windows.Forms.CheckBox
+    Friend WithEvents fraMtlFtg As System.Windows.Forms.GroupBox
+    Friend WithEvents chkPlot_MtlC As System.Windows.Forms.CheckBox
+    Friend WithEvents fraType_C As System.Windows.Forms.GroupBox
+    Friend WithEvents radProb_MtlC As System.Windows.Forms.RadioButton
+    Friend WithEvents radDeter_MtlC As System.Windows.Forms.RadioButton
+    Friend WithEvents lblMean_Mtlc As System.Windows.Forms.Label
+    Friend WithEvents lblStdDev_MtlC As System.Windows.Forms.Label
+    Friend WithEvents cboType_MtlC As System.Windows.Forms.ComboBox
+    Friend WithEvents txtMean_Mtlc As System.Windows.Forms.TextBox
+    Friend WithEvents txtStdDev_MtlC As System.Windows.Forms.TextBox
+    Friend WithEvents lblMtl_C As System.Windows.Forms.Label
+    Friend WithEvents txtMtl_C As System.Windows.Forms.TextBox
+    Friend WithEvents lblUnitsStdDevPriMem As System.Windows.Forms.Label
+    Friend WithEvents lblUnitsMeanPriMem As System.Windows.Forms.Label
+    Friend WithEvents lblUnitsStdDevSecMem As System.Windows.Forms.Label
+    Friend WithEvents lblUnitsMeanSecMem As System.Windows.Forms.Label
+    Friend WithEvents picFlaw As System.Windows.Forms.PictureBox
+    Public WithEvents cboFracBendRest As System.Windows.Forms.ComboBox
+    Public WithEvents cboFracWeldOrient As System.Windows.Forms.ComboBox
+    Friend WithEvents fraCrackGrowthLmts As System.Windows.Forms.GroupBox
+    Friend WithEvents txtCrackSizeLmt As System.Windows.Forms.TextBox
+    Friend WithEvents lblUntisCrackSizeLmt As System.Windows.Forms.Label
+    Friend WithEvents lblCrackSizeLmt As System.Windows.Forms.Label
+    Friend WithEvents txtEndTimeLmt As System.Windows.Forms.TextBox
+    Friend WithEvents lblEndTimeLmt As System.Windows.Forms.Label
+    Friend WithEvents txtSIFThresh As System.Windows.Forms.TextBox
+    Friend WithEvents lblSIFThresh As System.Windows.Forms.Label
+    Friend WithEvents lblUnitsSIFThresh As System.Windows.Forms.Label
+    Friend WithEvents txtConvergeTol As System.Windows.Forms.TextBox
+    Friend WithEvents lblConvergeTol As System.Windows.Forms.Label
+    Friend WithEvents txtTargetFailProb As System.Windows.Forms.TextBox
+    Friend WithEvents lblTargetFailProb As System.Windows.Forms.Label
+    Friend WithEvents lblUnitsEndTimeLmt As System.Windows.Forms.Label
+    Friend WithEvents cmdRunProgress As System.Windows.Forms.Button
+    Friend WithEvents pbRunProgress As System.Windows.Forms.ProgressBar
+    Public WithEvents cmdHelp As System.Windows.Forms.Button
+    Friend WithEvents cmdExit As System.Windows.Forms.Button
+    Friend WithEvents chkPlotPriBend As System.Windows.Forms.CheckBox
+    Friend WithEvents lblUnitsStdDevPriBend As System.Windows.Forms.Label
+    Friend WithEvents lblUnitsMean_PriBend As System.Windows.Forms.Label
+    Friend WithEvents lblUnitsPriBend As System.Windows.Forms.Label
+    Friend WithEvents lblPriBend As System.Windows.Forms.Label
+    Friend WithEvents txtPriBend As System.Windows.Forms.TextBox
+    Friend WithEvents fraParmPriBend As System.Windows.Forms.GroupBox
+    Friend WithEvents radProb_PriBend As System.Windows.Forms.RadioButton
+    Friend WithEvents radDeter_PriBend As System.Windows.Forms.RadioButton
+    Friend WithEvents lblMean_PriBend As System.Windows.Forms.Label
+    Friend WithEvents lblStdDevPriBend As System.Windows.Forms.Label
+    Friend WithEvents cboTypePriBend As System.Windows.Forms.ComboBox
+End Class
