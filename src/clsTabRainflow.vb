@@ -6,6 +6,36 @@ Imports C1.Win.C1Chart
 
 Public Class clsTabRainflow
 
+    Public Enum eForm
+        MainForm = 0
+        AppendPressureForm = 1
+    End Enum
+
+    Public Enum eLoadType
+        PressureLoad = 0
+        StressLoad = 1
+        ForceLoad = 2
+        MomentLoad = 3
+    End Enum
+
+    Public Enum eLoadTypeNonFactor
+        PressureLoadNonFactor = 0
+        StressLoadNonFactor = 1
+        ForceLoadNonFactor = 2
+        MomentLoadNonFactor = 3
+    End Enum
+
+    Public Enum eSSIEqType
+        Sachs_Equation = 0
+        Rossin_Equation = 1
+        Strain_Life_without_Mean_Stress_Correction = 2
+    End Enum
+
+    Public Enum eLoadUnits
+        Metric = 0
+        Imperial = 1
+    End Enum
+
     Private m_fsInput As System.IO.FileStream
     Private m_frRead As System.IO.StreamReader
     Private m_frBinRead As System.IO.BinaryReader

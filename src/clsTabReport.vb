@@ -6,8 +6,6 @@ Imports System.Runtime.InteropServices
 Partial Public Class clsTabReport
 
     ''''' GET TEMP. FILE '''''
-    Private Declare Function GetTempFilename Lib "kernel32" Alias "GetTempFileNameA" (ByVal lpszPath As String, ByVal lpPrefixString As String, ByVal wUnique As Integer, ByVal lpTempFilename As String) As Integer
-    Private Declare Function GetTempPath Lib "kernel32" Alias "GetTempPathA" (ByVal nBufferLength As Integer, ByVal lpBuffer As String) As Integer
 
     Private mbFracSIUnits As Boolean
     Private mvParseDummy1 As Object

@@ -38,6 +38,7 @@ Partial Class frmMain
     Public WithEvents cmdRainReset As System.Windows.Forms.Button
     Public WithEvents cmdRainSaveChart As System.Windows.Forms.Button
     Friend WithEvents chrtRainTab As C1.Win.C1Chart.C1Chart
+    Public WithEvents picDelrBmp As System.Windows.Forms.PictureBox
     Public WithEvents cmdFtgHelp As System.Windows.Forms.Button
     Public WithEvents cmdFtgReset As System.Windows.Forms.Button
     Public WithEvents cmdFtgPrintChrt As System.Windows.Forms.Button

@@ -48,7 +48,7 @@ Partial Public Class frmMain
     ''' The shared tab objects are released first, and then End stops the whole program at once, so
     ''' closing this window always ends the application.
     ''' </summary>
-    Private Sub frmMain_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs)
+    Private Sub frmMain_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
         gclsRainTab = Nothing
         gclsFtgTab = Nothing
         gclsFracTab = Nothing
@@ -61,7 +61,7 @@ Partial Public Class frmMain
     ''' The shared tab objects are created before anything else because every later step in this
     ''' routine calls into them.
     ''' </summary>
-    Private Sub frmMain_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub frmMain_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Load
         'This routine initializes everthing before the user sees anything on screen
         gclsRainTab = New clsTabRainflow
         gclsFtgTab = New clsTabFtg

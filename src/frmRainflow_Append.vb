@@ -120,7 +120,7 @@ Public Class frmRainflow_Append
 
                             lblconvAppend.Enabled = True
                             lblconvAppend.Text = System.Math.Round(CDbl(fDataLowLimit), 6)
-                            gclsRainTab.sHistBaseDt = gclsRainTab.get_sTimeStep(1)
+                            gclsRainTab.sHistBaseDt = gclsRainTab.sTimeStep(1)
                         Else
                             lblOldUnits.Enabled = False
                         End If

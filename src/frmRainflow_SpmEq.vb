@@ -413,54 +413,54 @@ Public Class frmRainflow_SpmEq
 			'depending on choice
 			If iChoice = MsgBoxResult.Yes Then
 				'save defaults
-				gclsRainTab.Item(1) = Me.cboAnalysisType.SelectedIndex 'general
+				gclsRainTab.fGeoSpmEqDef(1) = Me.cboAnalysisType.SelectedIndex 'general
 				' Lengths and stress are converted from display units to SI with gfDispToSILinear
 				' and gfDispToSIStress before saving. Transfer functions and the SN flag are
 				' stored unscaled.
-				gclsRainTab.Item(2) = CSng(Me.txtWallThick.Text) * gfDispToSILinear
+				gclsRainTab.fGeoSpmEqDef(2) = CSng(Me.txtWallThick.Text) * gfDispToSILinear
 				'determine if flat plate or shell
 				If Me.cboAnalysisType.SelectedIndex < 2 Then
 					'determine if it is diameter or plate width
 					If Me.cboAnalysisType.SelectedIndex = 0 Then
-						gclsRainTab.Item(3) = CSng(Me.txtPipeD.Text) * gfDispToSILinear
+						gclsRainTab.fGeoSpmEqDef(3) = CSng(Me.txtPipeD.Text) * gfDispToSILinear
 						' Whichever geometry is not on screen (width or diameter) is saved from
 						' its cached value.
-						gclsRainTab.Item(4) = mfPlateW * gfDispToSILinear
+						gclsRainTab.fGeoSpmEqDef(4) = mfPlateW * gfDispToSILinear
 					Else
-						gclsRainTab.Item(3) = mfDiam * gfDispToSILinear
-						gclsRainTab.Item(4) = CSng(Me.txtPipeD.Text) * gfDispToSILinear
+						gclsRainTab.fGeoSpmEqDef(3) = mfDiam * gfDispToSILinear
+						gclsRainTab.fGeoSpmEqDef(4) = CSng(Me.txtPipeD.Text) * gfDispToSILinear
 					End If
 					'store the other fields
-					gclsRainTab.Item(5) = CSng(Me.txtDepth.Text) * gfDispToSILinear
-					gclsRainTab.Item(6) = CSng(Me.txtLength.Text) * gfDispToSILinear
+					gclsRainTab.fGeoSpmEqDef(5) = CSng(Me.txtDepth.Text) * gfDispToSILinear
+					gclsRainTab.fGeoSpmEqDef(6) = CSng(Me.txtLength.Text) * gfDispToSILinear
 					'sn info
 					If miLinear = 0 Then
 						' Item(9) stores 1 for linear and 0 for bi-linear, the reverse of the
 						' combo index.
-						gclsRainTab.Item(9) = 1
+						gclsRainTab.fGeoSpmEqDef(9) = 1
 					Else
-						gclsRainTab.Item(9) = 0
+						gclsRainTab.fGeoSpmEqDef(9) = 0
 					End If
-					gclsRainTab.Item(10) = mfMemTF
-					gclsRainTab.Item(11) = mfBendTF
+					gclsRainTab.fGeoSpmEqDef(10) = mfMemTF
+					gclsRainTab.fGeoSpmEqDef(11) = mfBendTF
 				Else
 					'set undefined value for diam and width
-					gclsRainTab.Item(3) = mfDiam * gfDispToSILinear
-					gclsRainTab.Item(4) = mfPlateW * gfDispToSILinear
-					gclsRainTab.Item(5) = CSng(mdDepth) * gfDispToSILinear
-					gclsRainTab.Item(6) = CSng(mdLength) * gfDispToSILinear
+					gclsRainTab.fGeoSpmEqDef(3) = mfDiam * gfDispToSILinear
+					gclsRainTab.fGeoSpmEqDef(4) = mfPlateW * gfDispToSILinear
+					gclsRainTab.fGeoSpmEqDef(5) = CSng(mdDepth) * gfDispToSILinear
+					gclsRainTab.fGeoSpmEqDef(6) = CSng(mdLength) * gfDispToSILinear
 					'sn info
 					If cboSNCurve.SelectedIndex = 0 Then
-						gclsRainTab.Item(9) = 1
+						gclsRainTab.fGeoSpmEqDef(9) = 1
 					Else
-						gclsRainTab.Item(9) = 0
+						gclsRainTab.fGeoSpmEqDef(9) = 0
 					End If
-					gclsRainTab.Item(10) = CSng(Me.txtDepth.Text)
-					gclsRainTab.Item(11) = CSng(Me.txtLength.Text)
+					gclsRainTab.fGeoSpmEqDef(10) = CSng(Me.txtDepth.Text)
+					gclsRainTab.fGeoSpmEqDef(11) = CSng(Me.txtLength.Text)
 				End If
-				gclsRainTab.Item(7) = CSng(Me.txtYS.Text) * gfDispToSIStress
+				gclsRainTab.fGeoSpmEqDef(7) = CSng(Me.txtYS.Text) * gfDispToSIStress
 				' Stored as a ratio; for example "60" becomes 0.6.
-				gclsRainTab.Item(8) = CSng(Me.txtFraction.Text) / 100
+				gclsRainTab.fGeoSpmEqDef(8) = CSng(Me.txtFraction.Text) / 100
 
 				'create new file io write as global module object is a class
 				Dim newFl As New clsFileIOWrite

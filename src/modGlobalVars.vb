@@ -23,6 +23,7 @@ Module modGlobalVars
     '                                surface flaws primarily for the BS7910 critera
     Public gbFracFTGCalc As Boolean ' This will determine whether to do just a fracture or just a fatigue calc
     Public gsTitle As String
+    Public Const CR As String = vbCr ' line break in message texts
     ''' <summary>
     ''' Nothing until allocated.
     ''' </summary>

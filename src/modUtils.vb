@@ -52,13 +52,11 @@ Module modUtils
     Public Const PI As Double = 3.14159
 
     'Used with LockWindowUpdate API to freeze RTB updates
-    Public Declare Function LockWindowUpdate Lib "user32" (ByVal hWnd As Integer) As Integer
     Public Const WM_CLEAR As Int32 = &H303
     Public Const WM_PASTE As Int32 = &H302
     ''' <summary>
     ''' lParam is ByRef, so a literal goes as the address of a temporary; WM_PASTE ignores lParam.
     ''' </summary>
-    Public Declare Function SendMessage Lib "user32" Alias "SendMessageA" (ByVal hWnd As Integer, ByVal wMsg As Integer, ByVal wParam As Integer, ByRef lParam As Long) As Integer
     Public Declare Function SendMessageByNum Lib "user32" Alias "SendMessageA" (ByVal hWnd As Integer, ByVal wMsg As Integer, ByVal wParam As Integer, ByVal lParam As Integer) As Integer
     'Unit conversions variable updates:
     Public Sub SetUnitConversionsVars(ByVal iUnits As Integer)

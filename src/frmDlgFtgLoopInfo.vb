@@ -1,0 +1,3 @@
+Public Class frmDlgFtgLoopInfo
+    Inherits System.Windows.Forms.Form
+End Class

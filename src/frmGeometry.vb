@@ -1,0 +1,3 @@
+Public Class frmGeometry
+    Inherits System.Windows.Forms.Form
+End Class
