@@ -9,10 +9,17 @@ Imports System.Threading
 Public Module Ui
     Private ReadOnly mWork As New System.Collections.Concurrent.BlockingCollection(Of Action)
     Private mThread As Thread
-    Private ReadOnly mAnswers As New List(Of Func(Of Form, Boolean))
+    Private ReadOnly mAnswers As New List(Of Answer)
+    Private mPosted As Boolean
     Private mTimer As Windows.Forms.Timer
-    ''' <summary>Texts of the message boxes answered during the last Run.</summary>
+    ''' <summary>Texts of the message boxes seen during the last Run.</summary>
     Public ReadOnly Messages As New List(Of String)
+
+    ''' <summary>What to do with a form the step opens.</summary>
+    Public Class Answer
+        Public Match As Func(Of Form, Boolean)
+        Public Act As Action(Of Form)
+    End Class
 
     ''' <summary>The program's main window, started once (frmMain_Load runs then).</summary>
     Public ReadOnly Property Main As frmMain
@@ -23,8 +30,8 @@ Public Module Ui
         End Get
     End Property
 
-    ''' <summary>Runs a step on the UI thread; each answer handles the first open form it accepts.</summary>
-    Public Sub Run(ByVal action As Action, ByVal ParamArray answers As Func(Of Form, Boolean)())
+    ''' <summary>Runs a step on the UI thread; the answers handle, in their order, the forms the step opens.</summary>
+    Public Sub Run(ByVal action As Action, ByVal ParamArray answers As Answer())
         If mThread Is Nothing Then
             mThread = New Thread(Sub()
                                      For Each a As Action In mWork.GetConsumingEnumerable()
@@ -42,9 +49,10 @@ Public Module Ui
                               Messages.Clear()
                               mAnswers.Clear()
                               mAnswers.AddRange(answers)
+                              mPosted = False
                               If mTimer Is Nothing Then
                                   mTimer = New Windows.Forms.Timer With {.Interval = 50}
-                                  AddHandler mTimer.Tick, AddressOf Answer
+                                  AddHandler mTimer.Tick, AddressOf Tick
                               End If
                               mTimer.Start()
                               Dim m As frmMain = Main
@@ -59,26 +67,30 @@ Public Module Ui
                       End Sub)
             done.Wait()
         End Using
-        If failure IsNot Nothing Then Throw New Exception("UI step failed: " & failure.Message, failure)
+        If failure IsNot Nothing Then Throw New Exception("UI step failed: " & failure.ToString(), failure)
     End Sub
 
-    Private Sub Answer(ByVal sender As Object, ByVal e As EventArgs)
+    ''' <summary>
+    ''' Tries the next answer on each open form. Its action is posted, so the timer keeps ticking
+    ''' while the action waits in a dialog of its own.
+    ''' </summary>
+    Private Sub Tick(ByVal sender As Object, ByVal e As EventArgs)
+        If mPosted Then Return
         For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
             If Not f.Visible OrElse TypeOf f Is frmMain Then Continue For
-            If f.GetType().Name = "MessageBoxForm" Then
-                Messages.Add(MessageText(f))
-            End If
-            For Each a In mAnswers.ToList()
-                If a(f) Then
-                    mAnswers.Remove(a)
-                    Return
-                End If
-            Next
+            Dim isMessage As Boolean = f.GetType().Name = "MessageBoxForm"
+            Dim a As Answer = If(mAnswers.Count > 0 AndAlso mAnswers(0).Match(f), mAnswers(0), Nothing)
+            If a Is Nothing AndAlso Not isMessage Then Continue For
+            If isMessage Then Messages.Add(MessageText(f))
+            If a IsNot Nothing Then mAnswers.RemoveAt(0)
             ' A message box nobody asked to answer is closed with its first button.
-            If f.GetType().Name = "MessageBoxForm" Then
-                Click(f, Nothing)
-                Return
-            End If
+            Dim act As Action(Of Form) = If(a Is Nothing, Sub(x) Click(x, Nothing), a.Act)
+            mPosted = True
+            f.BeginInvoke(New MethodInvoker(Sub()
+                                                mPosted = False
+                                                act(f)
+                                            End Sub))
+            Return
         Next
     End Sub
 
@@ -108,32 +120,32 @@ Public Module Ui
     End Function
 
     ''' <summary>An answer: on a form of type T, do act.</summary>
-    Public Function OnForm(Of T As Form)(ByVal act As Action(Of T)) As Func(Of Form, Boolean)
-        Return Function(f)
-                   If Not TypeOf f Is T Then Return False
-                   act(DirectCast(f, T))
-                   Return True
-               End Function
+    Public Function OnForm(Of T As Form)(ByVal act As Action(Of T)) As Answer
+        Return New Answer With {.Match = Function(f) TypeOf f Is T, .Act = Sub(f) act(DirectCast(f, T))}
     End Function
 
     ''' <summary>An answer: a message box containing text gets the button caption.</summary>
-    Public Function OnMessage(ByVal text As String, ByVal caption As String) As Func(Of Form, Boolean)
-        Return Function(f)
-                   If f.GetType().Name <> "MessageBoxForm" OrElse Not MessageText(f).Contains(text) Then Return False
-                   Click(f, caption)
-                   Return True
-               End Function
+    Public Function OnMessage(ByVal text As String, ByVal caption As String) As Answer
+        Return New Answer With {.Match = Function(f) f.GetType().Name = "MessageBoxForm" AndAlso MessageText(f).Contains(text),
+                                .Act = Sub(f) Click(f, caption)}
     End Function
 
     ''' <summary>An answer: the open or save file dialog gets the file name and is confirmed.</summary>
-    Public Function OnFileDialog(ByVal fileName As String) As Func(Of Form, Boolean)
-        Return Function(f)
-                   If f.GetType().Name <> "DialogForm" Then Return False
-                   Dim box = AllControls(f).OfType(Of ComboBox)().First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown)
-                   box.Text = fileName
-                   Dim ok = AllControls(f).OfType(Of Button)().First(Function(b) b.Text.Replace("&", "") = "Open" OrElse b.Text.Replace("&", "") = "Save")
-                   ok.PerformClick()
-                   Return True
-               End Function
+    Public Function OnFileDialog(ByVal fileName As String) As Answer
+        Return New Answer With {.Match = Function(f) f.GetType().Name = "DialogForm",
+                                .Act = Sub(f)
+                                           Dim box = AllControls(f).OfType(Of ComboBox)().First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown)
+                                           box.Text = fileName
+                                           AllControls(f).OfType(Of Button)().First(Function(b) b.Text.Replace("&", "") = "Open" OrElse b.Text.Replace("&", "") = "Save").PerformClick()
+                                       End Sub}
+    End Function
+
+    ''' <summary>An answer: the input box titled title gets the text and OK.</summary>
+    Public Function OnInputBox(ByVal title As String, ByVal text As String) As Answer
+        Return New Answer With {.Match = Function(f) f.Text = title AndAlso AllControls(f).OfType(Of TextBox)().Count = 1,
+                                .Act = Sub(f)
+                                           AllControls(f).OfType(Of TextBox)().First().Text = text
+                                           Click(f, "OK")
+                                       End Sub}
     End Function
 End Module
