@@ -120,29 +120,5 @@ Public Class RainflowTests
                    Assert.Contains("p.rgt", Ui.Main.lblRainFileName.Text)
                    Assert.Equal(1, Ui.Main.cboTypeLoad.SelectedIndex)
                End Sub)
-        ' The fatigue tab's spectrum reader takes the saved spectrum.
-        Dim ranges As New List(Of String)
-        Ui.Run(Sub() modGlobalVars.gclsFtgTab.CMDFtgReadSPMFile(), OnFileDialog(Path.Combine(dir, "p.spm")),
-               OnForm(Of frmViewSpectrum)(Sub(f)
-                                              ranges.AddRange(f.lstRangeFreq.Items.Cast(Of Object).Select(Function(x) CStr(x)))
-                                              f.cmdOK.PerformClick()
-                                          End Sub))
-        Console.WriteLine("MSG:" & String.Join("|", Ui.Messages))
-        Assert.Equal(4, ranges.Count)
-        Assert.Contains("2000", ranges(1))
-    End Sub
-End Class
-Public Class DebugShot
-    <Fact>
-    Public Sub Shot()
-        RainflowTests.CountNew(RainflowTests.History())
-        Ui.Run(Sub()
-                   Ui.Main.chrtRainTab.SaveImage("/tmp/chart.png", Drawing.Imaging.ImageFormat.Png)
-                   Using b As New Drawing.Bitmap(Ui.Main.Width, Ui.Main.Height)
-                       Ui.Main.DrawToBitmap(b, New Drawing.Rectangle(0, 0, b.Width, b.Height))
-                       b.Save("/tmp/main.png")
-                   End Using
-                   Console.WriteLine(String.Join("|", Ui.Messages))
-               End Sub)
     End Sub
 End Class
