@@ -280,7 +280,7 @@ Public Class clsCalcRain
 
       ' Time differences must follow time order, so this runs before ReOrderMinMaxArr rotates the
       ' history.
-      GetDelta(lNPts, mf_alMaxMinHistory, ms_alTimeStep) 								'get the time steps
+      GetDelta(lNPts + 1, mf_alMaxMinHistory, ms_alTimeStep) 								'get the time steps
 
       'reorder load array from pmax add point at end of history
       ReOrderMinMaxArr(lCounter, lNPts, lPMax, fReorderLoad, mf_alMaxMinHistory, sOrder_Time)
@@ -1429,6 +1429,7 @@ ErrorHandler:
     Next
 
     mlRainPMax = lPMax
+    mfNewMaxP = CType(mf_alMaxMinHistory(lPMax), Single)
 
   End Sub
 

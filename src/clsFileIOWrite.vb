@@ -264,9 +264,9 @@ Partial Public Class clsFileIOWrite
     ''' </summary>
     Public Function SaveRGMFile(ByRef FileName As String) As Boolean
         Dim i As Integer
-        ' Append adds to an existing file instead of replacing it. The stream is opened before the
-        ' Try, so a failure to open reaches the caller instead of the message box.
-        fsOutput = New IO.FileStream(FileName, IO.FileMode.Append, IO.FileAccess.Write)
+        ' Create replaces an existing file. The stream is opened before the Try, so a failure to
+        ' open reaches the caller instead of the message box.
+        fsOutput = New IO.FileStream(FileName, IO.FileMode.Create, IO.FileAccess.Write)
         bwOutput = New IO.BinaryWriter(fsOutput)
         Dim lPMax As Single
         Dim lNode As Integer

@@ -1395,7 +1395,7 @@ Public Class clsTabRainflow
     ''' <summary>
     ''' Layout of mfGeoSpmEqDef: 1 type, 2 thickness, 3 diameter, 4 width, 5 depth, 6 length, 7
     ''' yield stress, 8 fraction, 9 linear S-N flag (1 = linear), 10 membrane factor, 11 bending
-    ''' factor; index 0 is not read. Lengths are divided by gfSILinearToDisp and the yield stress by
+    ''' factor; index 0 is not read. Lengths are multiplied by gfSILinearToDisp and the yield stress by
     ''' gfSIStressToDisp.
     ''' </summary>
     Public Sub SetQYEVals()
@@ -1403,12 +1403,12 @@ Public Class clsTabRainflow
         frmMain.chkLoadQYC.CheckState = CheckState.Unchecked
         With gclsRainTab
             .iQYType = CInt(Me.fGeoSpmEqDef(1))
-            .fQYCThick = Me.fGeoSpmEqDef(2) / gfSILinearToDisp
-            .fQYCDiam = Me.fGeoSpmEqDef(3) / gfSILinearToDisp
-            .fQYCWidth = Me.fGeoSpmEqDef(4) / gfSILinearToDisp
-            .dQYCDepth = Me.fGeoSpmEqDef(5) / gfSILinearToDisp
-            .dQYCLength = Me.fGeoSpmEqDef(6) / gfSILinearToDisp
-            .fQYCys = Me.fGeoSpmEqDef(7) / gfSIStressToDisp
+            .fQYCThick = Me.fGeoSpmEqDef(2) * gfSILinearToDisp
+            .fQYCDiam = Me.fGeoSpmEqDef(3) * gfSILinearToDisp
+            .fQYCWidth = Me.fGeoSpmEqDef(4) * gfSILinearToDisp
+            .dQYCDepth = Me.fGeoSpmEqDef(5) * gfSILinearToDisp
+            .dQYCLength = Me.fGeoSpmEqDef(6) * gfSILinearToDisp
+            .fQYCys = Me.fGeoSpmEqDef(7) * gfSIStressToDisp
             ' In English units the yield stress is rounded to a whole number.
             If .iLoadUnits = 1 Then
                 Dim sYs As String = CStr(Math.Round(CDbl(.fQYCys), 0))

@@ -37,7 +37,7 @@ Partial Public Class frmMain
         CheckCBOContents(cboRainChart, gclsRainTab.iListIndex)
     End Sub
 
-    Private Sub chkLoadQYC_CheckStateChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles chkLoadQYC.CheckStateChanged
+    Private Sub chkLoadQYC_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles chkLoadQYC.CheckedChanged
         gclsRainTab.ChkSpmEqCode()
     End Sub
 

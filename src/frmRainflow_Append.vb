@@ -155,6 +155,7 @@ Public Class frmRainflow_Append
                 .fNewTime = .fTotalTime
             End If
             .fMaxP = .fNewMaxP
+            .fMeanPressure = .fNewMeanPressure
             .fMaxrange = .fNewMaxRange
         End With
         frmMain.SetRainTabUnits()
@@ -374,7 +375,7 @@ Public Class frmRainflow_Append
         ' For example, with bound 2 and three files, the list grows to 5 and the files go into 3,
         ' 4 and 5.
         iUpperval = CShort(gclsRainTab.msFileList.GetUpperBound(0))
-        gclsRainTab.UnitsConversion(False, fBase, mioldLoadType)
+        If Not gclsRainTab.UnitsConversion(False, fBase, mioldLoadType) Then Exit Sub
         ' Files are read, stored and listed in the sorted order, not the dialog order. The sort
         ' can also clear mbReadFile, which skips all reads.
         gclsRainTab.SortCSVFilesByDate(vsFiles, mbReadFile, 0)

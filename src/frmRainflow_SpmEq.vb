@@ -354,7 +354,7 @@ Public Class frmRainflow_SpmEq
 	''' </summary>
 	Private Sub SavePrevVals()
 		'store the current values entered
-		If miOldAnalysisType = 0 Or miOldAnalysisType = 1 Then 'check if previous was other than membrane
+		If miOldAnalysisType = 0 Or (miOldAnalysisType = 1 And gclsRainTab.iLoadType <> 0) Then 'check if previous was other than membrane
 			'set the thickness textbox values
 			If IsNumeric(Me.txtWallThick.Text) Then
 				mfThick = CSng(Me.txtWallThick.Text)
@@ -386,7 +386,7 @@ Public Class frmRainflow_SpmEq
 			Else
 				mdLength = 0
 			End If
-		ElseIf miOldAnalysisType = 2 Then 'check if previous is membrane
+		ElseIf miOldAnalysisType = 2 Or gclsRainTab.iLoadType = 0 Then 'check if previous is membrane
 			'store sn info
 			miLinear = Me.cboSNCurve.SelectedIndex
 			'set the textbox values for those geo types that this applies, ie,
@@ -413,13 +413,13 @@ Public Class frmRainflow_SpmEq
 			'depending on choice
 			If iChoice = MsgBoxResult.Yes Then
 				'save defaults
-				gclsRainTab.fGeoSpmEqDef(1) = Me.cboAnalysisType.SelectedIndex 'general
+				gclsRainTab.fGeoSpmEqDef(1) = If(gclsRainTab.iLoadType = 0 And Me.cboAnalysisType.SelectedIndex = 1, 2, Me.cboAnalysisType.SelectedIndex) 'general
 				' Lengths and stress are converted from display units to SI with gfDispToSILinear
 				' and gfDispToSIStress before saving. Transfer functions and the SN flag are
 				' stored unscaled.
 				gclsRainTab.fGeoSpmEqDef(2) = CSng(Me.txtWallThick.Text) * gfDispToSILinear
 				'determine if flat plate or shell
-				If Me.cboAnalysisType.SelectedIndex < 2 Then
+				If gclsRainTab.fGeoSpmEqDef(1) < 2 Then
 					'determine if it is diameter or plate width
 					If Me.cboAnalysisType.SelectedIndex = 0 Then
 						gclsRainTab.fGeoSpmEqDef(3) = CSng(Me.txtPipeD.Text) * gfDispToSILinear

@@ -66,6 +66,195 @@ Public Class RainflowTests
         Ui.Run(Sub() Ui.Main.cmdRainSave.PerformClick(), OnFileDialog(Path.Combine(dir, name & ".spm")))
     End Sub
 
+    ''' <summary>Shows the summary form and returns its labels by name.</summary>
+    Friend Shared Function Summary() As Dictionary(Of String, String)
+        Dim labels As New Dictionary(Of String, String)
+        Ui.Run(Sub() Ui.Main.cmdRainSummary.PerformClick(),
+               OnForm(Of frmRainflow_Summary)(Sub(f)
+                                                  For Each c In AllControls(f).OfType(Of Label)()
+                                                      labels(c.Name) = c.Text
+                                                  Next
+                                                  f.cmdClose.PerformClick()
+                                              End Sub))
+        Return labels
+    End Function
+
+    <Fact>
+    Public Sub SummaryShowsDurationMaximumMeanAndRange()
+        CountNew(History())
+        Dim s = Summary()
+        Assert.Equal("1", s("lblTimeAll"))
+        Assert.Equal("5000", s("lblMaxLdAll"))
+        Assert.Equal("2812", s("lblMeanLdAll"))
+        Assert.Equal("4000", s("lblMaxRgAll"))
+        Assert.Equal("kPa", s("lblMaxLdAllUnits"))
+    End Sub
+
+    ''' <summary>
+    ''' R6, S-N severity indicator on the example counted as stress (MPa): a year (365 x the one
+    ''' day) of 2 x 2000, 1 x 3600 and 1 x 4000 MPa does as much damage (m = 3) as
+    ''' 365 x (2 x 2000^3 + 3600^3 + 4000^3) / (0.25 x 359)^3 = 63946268 cycles at 25 % of yield.
+    ''' </summary>
+    <Fact>
+    Public Sub SeverityIndicatorGivesAnnualSNDamage()
+        Dim csv = History()
+        Ui.Run(Sub()
+                   Ui.Main.cboUnitsLoad.SelectedIndex = 0
+                   Ui.Main.cboTypeLoad.SelectedIndex = 0
+                   Ui.Main.cmdRainNew.PerformClick()
+               End Sub,
+               OnForm(Of frmRainflow_New)(Sub(f) f.cmdSelect.PerformClick()),
+               OnFileDialog(csv),
+               OnForm(Of frmRainflow_New)(Sub(f) f.cmdRain.PerformClick()))
+        Ui.Run(Sub()
+                   Ui.Main.chkLoadQYC.Checked = True
+               End Sub,
+               OnForm(Of frmRainflow_SpmEq)(Sub(f)
+                                                f.cboAnalysisType.SelectedIndex = 2
+                                                f.cboSNCurve.SelectedIndex = 0
+                                                f.txtDepth.Text = "1"
+                                                f.txtLength.Text = "0"
+                                                f.txtYS.Text = "359"
+                                                f.txtFraction.Text = "25"
+                                                f.cmdOK.PerformClick()
+                                            End Sub))
+        Assert.Empty(Ui.Messages)
+        Dim s = Summary()
+        Assert.Equal("SN Damage Accumulation", s("lblSSIType"))
+        Assert.Equal("63946268", s("lblSpmIndVal"))
+        Ui.Run(Sub() Ui.Main.chkLoadQYC.Checked = False)
+    End Sub
+
+    ''' <summary>
+    ''' In imperial units the severity dialog offers the SI defaults (8.74 mm, 359 MPa) converted:
+    ''' 0.344 in and 52069 psi.
+    ''' </summary>
+    <Fact>
+    Public Sub SeverityDefaultsShowInImperialUnits()
+        Dim thick As String = "", ys As String = ""
+        Ui.Run(Sub()
+                   Ui.Main.cboUnitsLoad.SelectedIndex = 1
+                   Ui.Main.chkLoadQYC.Checked = True
+               End Sub,
+               OnForm(Of frmRainflow_SpmEq)(Sub(f)
+                                                f.cboAnalysisType.SelectedIndex = 0
+                                                thick = f.txtWallThick.Text
+                                                ys = f.txtYS.Text
+                                                f.cmdCancel.PerformClick()
+                                            End Sub))
+        Ui.Run(Sub() Ui.Main.cboUnitsLoad.SelectedIndex = 0)
+        Assert.Equal(0.344, CDbl(thick), 3)
+        Assert.Equal("52069", ys)
+    End Sub
+
+    ''' <summary>Points of the first series of the rainflow chart.</summary>
+    Private Shared Function Bars(ByVal m As frmMain) As String
+        Dim s = m.chrtRainTab.ChartGroups(0).ChartData.SeriesList(0)
+        Return String.Join(" ", Enumerable.Range(0, s.Length).Select(Function(i) s.X(i) & ":" & s.Y(i)))
+    End Function
+
+    ''' <summary>R7: scrolling, a new bin size, the load history and the 3-D range/mean chart.</summary>
+    <Fact>
+    Public Sub ChartKindsBinsScrollAnd3D()
+        CountNew(History())
+        Ui.Run(Sub()
+                   Dim m = Ui.Main
+                   Dim x = m.chrtRainTab.ChartArea.AxisX
+                   Assert.Equal(600, x.Min)
+                   m.cmdRainChrtMovePrev.PerformClick()
+                   Assert.Equal(0, x.Min)
+                   m.cmdRainChrtMoveNext.PerformClick()
+                   Assert.Equal(600, x.Min)
+                   m.txtRainBinRange.Text = "800"
+                   m.cmdRainRefresh.PerformClick()
+                   Assert.StartsWith("800:0 1600:0 2400:2 3200:0 4000:2", Bars(m))
+                   m.cboRainChart.SelectedIndex = 3
+                   Assert.StartsWith("40179:1000 40179.13:4000 40179.25:2000 40179.38:5000", Bars(m))
+                   m.cboRainChart.SelectedIndex = 4
+                   Assert.False(m.chrtRainTab.Visible)
+                   Assert.Equal("1", m.txtRainYAxis.Text)
+                   m.cboRainChart.SelectedIndex = 0
+               End Sub)
+        Assert.Empty(Ui.Messages)
+    End Sub
+
+    ''' <summary>R9: the chart is written as a JPEG picture of its bars; printing goes to the stand-in.</summary>
+    <Fact>
+    Public Sub SaveChartWritesJpegAndPrintRuns()
+        Dim jpg = Path.Combine(Folder("chart"), "c.jpg")
+        CountNew(History())
+        Ui.Run(Sub() Ui.Main.cmdRainSaveChart.PerformClick(), OnFileDialog(jpg))
+        Ui.Run(Sub() Ui.Main.cmdRainPrintChart.PerformClick())
+        Assert.Empty(Ui.Messages)
+        Using img = Drawing.Image.FromFile(jpg)
+            Assert.Equal(Drawing.Imaging.ImageFormat.Jpeg.Guid, img.RawFormat.Guid)
+            Dim bmp = New Drawing.Bitmap(img)
+            Dim dark = Enumerable.Range(0, bmp.Width).Count(Function(i) bmp.GetPixel(i, bmp.Height \ 2).GetBrightness() < 0.5)
+            Assert.True(dark > 2, "no bars drawn")
+        End Using
+    End Sub
+
+    ''' <summary>R10: Reset empties the tab and goes back to metric stress.</summary>
+    <Fact>
+    Public Sub ResetEmptiesTheTab()
+        CountNew(History())
+        Ui.Run(Sub()
+                   Dim m = Ui.Main
+                   m.cmdRainReset.PerformClick()
+                   Assert.Equal("", m.lblRainNumCycles.Text)
+                   Assert.False(m.cboRainChart.Enabled)
+                   Assert.False(m.cmdRainSummary.Enabled)
+                   Assert.Equal(0, m.cboUnitsLoad.SelectedIndex)
+                   Assert.Equal("Stress (MPa)", m.cboTypeLoad.Text)
+               End Sub)
+    End Sub
+
+    ''' <summary>
+    ''' Pressure loads list only Curved Shell and S-N: transfer functions typed for S-N survive a
+    ''' look at Curved Shell, and Defaults stores the S-N type (2) with them.
+    ''' </summary>
+    <Fact>
+    Public Sub SeverityDialogKeepsSNTransferFunctionsForPressure()
+        Dim depthShown As String = "", memBack As String = ""
+        Ui.Run(Sub()
+                   Ui.Main.cboUnitsLoad.SelectedIndex = 0
+                   Ui.Main.cboTypeLoad.SelectedIndex = 1
+                   Ui.Main.chkLoadQYC.Checked = True
+               End Sub,
+               OnForm(Of frmRainflow_SpmEq)(Sub(f)
+                                                f.cboAnalysisType.SelectedIndex = 1
+                                                f.txtDepth.Text = "2"
+                                                f.txtLength.Text = "0.5"
+                                                f.cboAnalysisType.SelectedIndex = 0
+                                                depthShown = f.txtDepth.Text
+                                                f.cboAnalysisType.SelectedIndex = 1
+                                                memBack = f.txtDepth.Text
+                                                f.cmdDefaults.PerformClick()
+                                            End Sub),
+               OnMessage("defaults", "Yes"),
+               OnForm(Of frmRainflow_SpmEq)(Sub(f) f.cmdCancel.PerformClick()))
+        Assert.Equal("2", memBack)
+        Assert.NotEqual("2", depthShown)
+        Assert.Equal(2.0F, modGlobalVars.gclsRainTab.fGeoSpmEqDef(1))
+        Assert.Equal(2.0F, modGlobalVars.gclsRainTab.fGeoSpmEqDef(10))
+        Assert.Equal(0.5F, modGlobalVars.gclsRainTab.fGeoSpmEqDef(11))
+        File.Delete(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "FCGeoDefaults.txt"))
+    End Sub
+
+    ''' <summary>Saving over an .rgm (the dialog asks first) replaces it, not adds a second record.</summary>
+    <Fact>
+    Public Sub SavingAnRgmAgainReplacesIt()
+        Dim rgm = Path.Combine(Folder("rgm"), "p.rgm")
+        CountNew(History())
+        Ui.Run(Sub()
+                   Dim w As New clsFileIOWrite
+                   Assert.True(w.SaveRGMFile(rgm))
+                   Dim once = New FileInfo(rgm).Length
+                   Assert.True(w.SaveRGMFile(rgm))
+                   Assert.Equal(once, New FileInfo(rgm).Length)
+               End Sub)
+    End Sub
+
     ''' <summary>A second day of pressure history, after the example.</summary>
     Friend Shared Function SecondDay(ByVal dir As String) As String
         Dim f = Path.Combine(dir, "p2.csv")
@@ -96,6 +285,34 @@ Public Class RainflowTests
                    Assert.Equal(1.75, modGlobalVars.gclsRainTab.fTotalTime, 3)
                    Assert.Equal({csv}, modGlobalVars.gclsRainTab.msFileList.Skip(2).ToArray())
                End Sub)
+        ' The summary keeps the original data's figures beside the combined ones.
+        Dim s = Summary()
+        Assert.Equal({"5000", "2812", "4000"}, {s("lblMaxLdOrig"), s("lblMeanLdOrig"), s("lblMaxRgOrig")})
+        Assert.Equal({"5000", "2750", "4000"}, {s("lblMaxLdAll"), s("lblMeanLdAll"), s("lblMaxRgAll")})
+    End Sub
+
+    ''' <summary>
+    ''' History chosen before a count is opened: the load types do not match, so the data is not
+    ''' read (it was read with the error factor -1) and Run stays off.
+    ''' </summary>
+    <Fact>
+    Public Sub AppendRefusesDataOfAnotherLoadType()
+        Dim csv = SecondDay(Folder("mismatch"))
+        Dim runEnabled As Boolean = True
+        CountNew(History())
+        Ui.Run(Sub()
+                   Ui.Main.cboTypeLoad.SelectedIndex = 0
+                   Ui.Main.cmdRainAppend.PerformClick()
+               End Sub,
+               OnForm(Of frmRainflow_Append)(Sub(f) f.cmdSelect.PerformClick()),
+               OnFileDialog(csv),
+               OnMessage("incompatible", "OK"),
+               OnForm(Of frmRainflow_Append)(Sub(f)
+                                                 runEnabled = f.cmdRain.Enabled
+                                                 f.cmdCancel.PerformClick()
+                                             End Sub))
+        Assert.False(runEnabled)
+        Assert.Equal(0, modGlobalVars.gclsRainTab.mfPressure.Length - 1)
     End Sub
 
     <Fact>
@@ -108,6 +325,9 @@ Public Class RainflowTests
         Assert.Equal("kPa, 1, 5000, 4000, 2812", spm(Array.IndexOf(spm, "Units, Time(days), Max Load, Max Range, Mean Load") + 1))
         Dim i = Array.IndexOf(spm, "Pressure, Frequency")
         Assert.Equal({"400, 0", "2000, 2", "3600, 1", "4000, 1", ""}, spm.Skip(i + 1).Take(5).ToArray())
+        ' Rates (kPa/s) of the four rising intervals 0.2778, 0.2778, 0.2315 and, the last one, 0.1389.
+        i = Array.IndexOf(spm, "Pressure/Time Ratio, Frequency")
+        Assert.Equal({"0.1388889, 1", "0.25, 1", "0.2777778, 2", ""}, spm.Skip(i + 2).Take(4).ToArray())
         ' R4: the saved count opens again and is counted the same.
         Ui.Run(Sub()
                    Ui.Main.cmdRainReset.PerformClick()

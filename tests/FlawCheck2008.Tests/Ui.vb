@@ -24,6 +24,8 @@ Public Module Ui
     ''' <summary>The program's main window, started once (frmMain_Load runs then).</summary>
     Public ReadOnly Property Main As frmMain
         Get
+            ' Default form instances belong to the thread that asks for them.
+            If Thread.CurrentThread IsNot mThread Then Throw New InvalidOperationException("Ui.Main is used only inside Ui.Run")
             Dim f As frmMain = FlawCheck2008.My.MyProject.Forms.frmMain
             If Not f.Visible Then f.Show()
             Return f
@@ -76,6 +78,7 @@ Public Module Ui
     ''' </summary>
     Private Sub Tick(ByVal sender As Object, ByVal e As EventArgs)
         If mPosted Then Return
+        If Environment.GetEnvironmentVariable("UI_TRACE") = "1" Then Console.Error.WriteLine(String.Join(", ", Application.OpenForms.Cast(Of Form).Select(Function(x) x.GetType().Name & If(x.Visible, "+", "-") & "'" & x.Text & "'")) & " answers=" & mAnswers.Count)
         For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
             If Not f.Visible OrElse TypeOf f Is frmMain Then Continue For
             Dim isMessage As Boolean = f.GetType().Name = "MessageBoxForm"
