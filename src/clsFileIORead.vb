@@ -120,6 +120,9 @@ Partial Public Class clsFileIORead
     Private Sub ReadGeoDefsFail()
 
         gclsFtgTab.bGeoDefShort = True
+        gclsFracTab.bGeoDefShort = True
+        ' SaveGeoDefaults writes the short flaw flag from iFlawLen.
+        gclsFtgTab.iFlawLen = 1
         gfGeoDefaults(1, 1) = 1.0#
         gfGeoDefaults(1, 2) = 50.0#
         gfGeoDefaults(2, 1) = 4.5#

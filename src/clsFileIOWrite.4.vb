@@ -145,9 +145,9 @@ Partial Public Class clsFileIOWrite
         ' fMinersLmt. Example: limit 1.0, TTF 50 years, time limit 25 years gives fRatio 0.02 and
         ' damage 0.5.
         fRatio = gfTab.fMinersLmt / gfTab.mfTTF
-        ' Sets the caller's fCycles through ByRef, scaling mf_CycleRes(1) by the same ratio as the
-        ' damage. Example: 1.0E+06 becomes 2.0E+04 at fRatio 0.02.
-        fCycles = fRatio * gfTab.mf_CycleRes(1)
+        ' Sets the caller's fCycles through ByRef: the cycles reached at the time limit. Example:
+        ' 1.0E+06 cycles to failure in 50 years give 5.0E+05 at 25 years.
+        fCycles = gfTab.mf_CycleRes(1) * gfTab.fTimeLimit / gfTab.mfTTF
         CalcNewRes = fRatio * gfTab.fTimeLimit
 
         gfTab = Nothing

@@ -986,7 +986,6 @@ Public Class clsTabFtg
             gclsFracTab.iFRACUnits = 1
             form.cboFracUnits.SelectedIndex = 1
             Me.sUnits = "in"
-            Me.sUnits = "psi"
             gclsFracTab.sUnits = "psi"
         End If
         ' Runs before InitFtgVars, which scales its SI defaults by the display factors, so the
@@ -3256,7 +3255,7 @@ Public Class clsTabFtg
 
         If sRtnStr = "" AndAlso Me.bExtremeLd Then
 
-            If Me.fExtremePrangeForm = 1 Or Me.fExtremeFreq <= 0 Or Me.fExtremeTime < 0 Then
+            If Me.fExtremePrangeForm <= 0 Or Me.fExtremeFreq <= 0 Or Me.fExtremeTime < 0 Then
 
                 sRtnStr = "Please enter missing Pressure Test data"
             End If

@@ -64,6 +64,14 @@ Partial Public Class frmMain
         gclsFtgTab.CMDFtgReadSPMFile()
     End Sub
 
+    Private Sub cmdFtgDefineSPM_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdFtgDefineSPM.Click
+        frmDefineSpectrum.ShowDialog()
+    End Sub
+
+    Private Sub cmdFtgOpts_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdFtgOpts.Click
+        frmFtgOpts.ShowDialog()
+    End Sub
+
     ''' <summary>
     ''' Each run (or Continue of a stepped run) works on new calculation objects; the state a
     ''' Continue needs is kept in gclsFtgTab.

@@ -74,12 +74,12 @@ Public Class frmSCF
                     .f_Mkb = .f_Mkbform
 
                     ' When all five factors are exactly 1, both tabs' SCF flags are cleared.
-                    ' Otherwise only the fracture flag is set.
+                    ' Otherwise the fatigue flag is set.
                     If .f_ktm = 1 And .f_ktb = 1 And .f_Mkm = 1 And .f_Mkb = 1 And .f_km = 1 Then
                         gclsFracTab.bFracSCF = 0
                         .bFtgSCF = 0
                     Else
-                        gclsFracTab.bFracSCF = 1
+                        .bFtgSCF = 1
                     End If
                 End With
             Else 'Frac tab
@@ -95,8 +95,8 @@ Public Class frmSCF
                     .f_Mkm = .f_Mkmform
                     .f_Mkb = .f_Mkbform
 
-                    ' Same rule as the fatigue branch: all factors equal to 1 clears both flags,
-                    ' and anything else sets the fracture flag.
+                    ' All factors equal to 1 clears both flags, and anything else sets the
+                    ' fracture flag.
                     If .f_ktm = 1 And .f_ktb = 1 And .f_Mkm = 1 And .f_Mkb = 1 And .f_km = 1 Then
                         .bFracSCF = 0
                         gclsFtgTab.bFtgSCF = 0

@@ -10,9 +10,11 @@ Public Class frmStressesSN
 	
 	Private Sub frmStressesSN_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Load
 		
-		' Setting SelectedIndex raises SelectedIndexChanged, which fills the unit labels and
-		' sUnits before the form shows.
+		' SelectedIndexChanged fills the unit labels and sUnits before the form shows. The combo
+		' keeps its index between showings, so setting the same index raises no event and the
+		' handler is called here too.
 		cboLoadType.SelectedIndex = gclsFtgTab.iSNLoadType
+		cboLoadType_SelectedIndexChanged(cboLoadType, EventArgs.Empty)
         txtBendingFunc.Text = gclsFtgTab.fBendingFunc.ToString
 		txtMembraneFunc.Text = gclsFtgTab.fMembraneFunc.ToString
 		

@@ -12,6 +12,7 @@ Public Class RainflowTests
     ''' <summary>Counts the example history through the New dialog (R2).</summary>
     Friend Shared Sub CountNew(ByVal csv As String)
         Ui.Run(Sub()
+                   Ui.Main.tabFlawCheck.SelectedIndex = 0
                    Ui.Main.cboUnitsLoad.SelectedIndex = 0
                    Ui.Main.cboTypeLoad.SelectedIndex = 1
                    Ui.Main.cmdRainNew.PerformClick()

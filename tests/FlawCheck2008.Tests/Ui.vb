@@ -11,6 +11,8 @@ Public Module Ui
     Private mThread As Thread
     Private ReadOnly mAnswers As New List(Of Answer)
     Private mPosted As Boolean
+    Private mStart As DateTime
+    Private mStuck As String
     Private mTimer As Windows.Forms.Timer
     ''' <summary>Texts of the message boxes seen during the last Run.</summary>
     Public ReadOnly Messages As New List(Of String)
@@ -52,6 +54,8 @@ Public Module Ui
                               mAnswers.Clear()
                               mAnswers.AddRange(answers)
                               mPosted = False
+                              mStart = DateTime.Now
+                              mStuck = Nothing
                               If mTimer Is Nothing Then
                                   mTimer = New Windows.Forms.Timer With {.Interval = 50}
                                   AddHandler mTimer.Tick, AddressOf Tick
@@ -60,6 +64,8 @@ Public Module Ui
                               Dim m As frmMain = Main
                               action()
                               Application.DoEvents()
+                              If mStuck IsNot Nothing Then Throw New TimeoutException("no answer for " & mStuck)
+                              If mAnswers.Count > 0 Then Throw New InvalidOperationException(mAnswers.Count & " expected form(s) did not open")
                           Catch ex As Exception
                               failure = ex
                           Finally
@@ -73,28 +79,32 @@ Public Module Ui
     End Sub
 
     ''' <summary>
-    ''' Tries the next answer on each open form. Its action is posted, so the timer keeps ticking
-    ''' while the action waits in a dialog of its own.
+    ''' Tries the next answer on the top-most form (the one that takes input). Its action is
+    ''' posted, so the timer keeps ticking while the action waits in a dialog of its own.
     ''' </summary>
     Private Sub Tick(ByVal sender As Object, ByVal e As EventArgs)
         If mPosted Then Return
         If Environment.GetEnvironmentVariable("UI_TRACE") = "1" Then Console.Error.WriteLine(String.Join(", ", Application.OpenForms.Cast(Of Form).Select(Function(x) x.GetType().Name & If(x.Visible, "+", "-") & "'" & x.Text & "'")) & " answers=" & mAnswers.Count)
-        For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
-            If Not f.Visible OrElse TypeOf f Is frmMain Then Continue For
-            Dim isMessage As Boolean = f.GetType().Name = "MessageBoxForm"
-            Dim a As Answer = If(mAnswers.Count > 0 AndAlso mAnswers(0).Match(f), mAnswers(0), Nothing)
-            If a Is Nothing AndAlso Not isMessage Then Continue For
-            If isMessage Then Messages.Add(MessageText(f))
-            If a IsNot Nothing Then mAnswers.RemoveAt(0)
-            ' A message box nobody asked to answer is closed with its first button.
-            Dim act As Action(Of Form) = If(a Is Nothing, Sub(x) Click(x, Nothing), a.Act)
-            mPosted = True
-            f.BeginInvoke(New MethodInvoker(Sub()
-                                                mPosted = False
-                                                act(f)
-                                            End Sub))
+        Dim f As Form = Application.OpenForms.Cast(Of Form).LastOrDefault(Function(x) x.Visible And Not TypeOf x Is frmMain)
+        If f Is Nothing Then Return
+        ' A step that waits a minute on a form nobody answers is ended: its forms are closed.
+        If (DateTime.Now - mStart).TotalSeconds > 60 Then
+            mStuck = f.GetType().Name & " '" & f.Text & "'"
+            f.Close()
             Return
-        Next
+        End If
+        Dim isMessage As Boolean = f.GetType().Name = "MessageBoxForm"
+        Dim a As Answer = If(mAnswers.Count > 0 AndAlso mAnswers(0).Match(f), mAnswers(0), Nothing)
+        If a Is Nothing AndAlso Not isMessage Then Return
+        If isMessage Then Messages.Add(MessageText(f))
+        If a IsNot Nothing Then mAnswers.RemoveAt(0)
+        ' A message box nobody asked to answer is closed with its first button.
+        Dim act As Action(Of Form) = If(a Is Nothing, Sub(x) Click(x, Nothing), a.Act)
+        mPosted = True
+        f.BeginInvoke(New MethodInvoker(Sub()
+                                            mPosted = False
+                                            act(f)
+                                        End Sub))
     End Sub
 
     Private Function MessageText(ByVal f As Form) As String
