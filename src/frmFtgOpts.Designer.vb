@@ -318,7 +318,7 @@ Partial Class frmFtgOpts
 		'fraExtreme
 		'
 		Me.fraExtreme.Location = New System.Drawing.Point(12, 338)
-		Me.fraExtreme.Size = New System.Drawing.Size(420, 104)
+		Me.fraExtreme.Size = New System.Drawing.Size(420, 118)
 		Me.fraExtreme.Name = "fraExtreme"
 		Me.fraExtreme.Text = "Pressure (Load) Test"
 		'
@@ -374,7 +374,7 @@ Partial Class frmFtgOpts
 		'
 		'chkSCF
 		'
-		Me.chkSCF.Location = New System.Drawing.Point(22, 450)
+		Me.chkSCF.Location = New System.Drawing.Point(22, 464)
 		Me.chkSCF.Size = New System.Drawing.Size(200, 20)
 		Me.chkSCF.Name = "chkSCF"
 		Me.chkSCF.Text = "Stress concentration factors"
@@ -382,7 +382,7 @@ Partial Class frmFtgOpts
 		'
 		'cmdSCF
 		'
-		Me.cmdSCF.Location = New System.Drawing.Point(230, 448)
+		Me.cmdSCF.Location = New System.Drawing.Point(230, 462)
 		Me.cmdSCF.Size = New System.Drawing.Size(90, 24)
 		Me.cmdSCF.Name = "cmdSCF"
 		Me.cmdSCF.Text = "SCFs..."
@@ -390,7 +390,7 @@ Partial Class frmFtgOpts
 		'
 		'chkRdmSpm
 		'
-		Me.chkRdmSpm.Location = New System.Drawing.Point(22, 476)
+		Me.chkRdmSpm.Location = New System.Drawing.Point(22, 490)
 		Me.chkRdmSpm.Size = New System.Drawing.Size(200, 20)
 		Me.chkRdmSpm.Name = "chkRdmSpm"
 		Me.chkRdmSpm.Text = "Random spectrum order"
@@ -398,7 +398,7 @@ Partial Class frmFtgOpts
 		'
 		'chkSave
 		'
-		Me.chkSave.Location = New System.Drawing.Point(230, 476)
+		Me.chkSave.Location = New System.Drawing.Point(230, 490)
 		Me.chkSave.Size = New System.Drawing.Size(200, 20)
 		Me.chkSave.Name = "chkSave"
 		Me.chkSave.Text = "Save crack growth files"
@@ -406,21 +406,21 @@ Partial Class frmFtgOpts
 		'
 		'lblMinersLmt
 		'
-		Me.lblMinersLmt.Location = New System.Drawing.Point(22, 505)
+		Me.lblMinersLmt.Location = New System.Drawing.Point(22, 519)
 		Me.lblMinersLmt.Size = New System.Drawing.Size(200, 17)
 		Me.lblMinersLmt.Name = "lblMinersLmt"
 		Me.lblMinersLmt.Text = "Palmgren-Miner Limit:"
 		'
 		'txtMinersLmt
 		'
-		Me.txtMinersLmt.Location = New System.Drawing.Point(222, 502)
+		Me.txtMinersLmt.Location = New System.Drawing.Point(222, 516)
 		Me.txtMinersLmt.Size = New System.Drawing.Size(70, 20)
 		Me.txtMinersLmt.Name = "txtMinersLmt"
 		Me.txtMinersLmt.TabIndex = 24
 		'
 		'cmdOK
 		'
-		Me.cmdOK.Location = New System.Drawing.Point(12, 534)
+		Me.cmdOK.Location = New System.Drawing.Point(12, 548)
 		Me.cmdOK.Size = New System.Drawing.Size(88, 25)
 		Me.cmdOK.Name = "cmdOK"
 		Me.cmdOK.Text = "OK"
@@ -428,7 +428,7 @@ Partial Class frmFtgOpts
 		'
 		'cmdCancel
 		'
-		Me.cmdCancel.Location = New System.Drawing.Point(112, 534)
+		Me.cmdCancel.Location = New System.Drawing.Point(112, 548)
 		Me.cmdCancel.Size = New System.Drawing.Size(88, 25)
 		Me.cmdCancel.Name = "cmdCancel"
 		Me.cmdCancel.Text = "Cancel"
@@ -436,7 +436,7 @@ Partial Class frmFtgOpts
 		'
 		'cmdHelp
 		'
-		Me.cmdHelp.Location = New System.Drawing.Point(212, 534)
+		Me.cmdHelp.Location = New System.Drawing.Point(212, 548)
 		Me.cmdHelp.Size = New System.Drawing.Size(88, 25)
 		Me.cmdHelp.Name = "cmdHelp"
 		Me.cmdHelp.Text = "&Help"
@@ -478,7 +478,7 @@ Partial Class frmFtgOpts
 		'
 		Me.AcceptButton = Me.cmdOK
 		Me.CancelButton = Me.cmdCancel
-		Me.ClientSize = New System.Drawing.Size(444, 571)
+		Me.ClientSize = New System.Drawing.Size(444, 585)
 		Me.Controls.Add(Me.fraLimits)
 		Me.Controls.Add(Me.fraThresh)
 		Me.Controls.Add(Me.fraRetard)

@@ -125,7 +125,7 @@ Partial Class frmGeometry
 		Me.fraFlawLen.Name = "fraFlawLen"
 		Me.fraFlawLen.Text = "Surface Flaw"
 		Me.optFPShort.Location = New System.Drawing.Point(10, 18)
-		Me.optFPShort.Size = New System.Drawing.Size(120, 20)
+		Me.optFPShort.Size = New System.Drawing.Size(138, 20)
 		Me.optFPShort.Name = "optFPShort"
 		Me.optFPShort.Text = "Short Surface Flaw"
 		Me.optFPShort.TabIndex = 8
