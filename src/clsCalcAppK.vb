@@ -158,8 +158,13 @@ Public Class clsCalcAppK
             ' Scalar values are copied here, so later scalar changes on gclsFracTab are not seen
             ' until this runs again.
             mfMinYs = .fMinYs
-            miNodeCount = .miNodeCount
             miStressDefn = .iStressDefn
+            ' Stresses from a file keep their case count in iNodeCount.
+            If miStressDefn = 1 Then
+                miNodeCount = .iNodeCount
+            Else
+                miNodeCount = .miNodeCount
+            End If
             mfMeanMem = .mfMeanMem
             miNodes = .miNodes
             mfMeanBend = .mfMeanBend
@@ -293,7 +298,8 @@ Public Class clsCalcAppK
             ' FractabForm does not call the Up-Down stress definitions so make sure these values are set
             If bBatch = False Then
                 ' Batch callers set the stress values themselves, so they are only reloaded from
-                ' the node arrays in form mode.
+                ' the node arrays (case l) in form mode.
+                miNodes = l
                 SetStressVars()
             End If
 

@@ -338,7 +338,7 @@ Partial Public Class clsCalcBS79102A
             mf_DelrRes = .mf_DelrRes
             mfSafeFacRes = .mfSafeFacRes
             mfFailLineRes = .mfFailLineRes
-            mfTimeRes = .mfFailLineRes
+            mfTimeRes = .mfTimeRes
             mfCycleRes = .mfCycleRes
             msLBBResults = .msLBBResults
 
@@ -353,7 +353,7 @@ Partial Public Class clsCalcBS79102A
 
             If lUpBnd <= 0 Then
                 mfLife = gclsFtgTab.mfLife
-                mfCycles = gclsFtgTab.mfLife
+                mfCycles = gclsFtgTab.mfCycles
             End If
         End With
     End Sub

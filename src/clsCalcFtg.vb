@@ -1998,6 +1998,9 @@ Public Class clsCalcFtg
             ' growth history.
             mclsCalcCS.md_alcLength = md_alcLength
             mclsCalcCS.md_alaDepth = md_alaDepth
+            ' A fracture assessment keeps its flaw sizes in the arrays.
+            mclsCalcCS.md_cLength = md_cLength
+            mclsCalcCS.md_aDepth = md_aDepth
 
             mclsCalcCS.mfCnt = mfCnt
             mclsCalcCS.mf_atRatio = mf_atRatio

@@ -160,8 +160,9 @@ Partial Public Class clsFileIORead
             End If
             If bFRead Then
                 Input(iFNum, vTempName)
+                ' The third column is the life in days, the fourth the cycles.
                 If IsNumeric(vTempName) Then
-                    nCycleData.Add(CSng(vTempName))
+                    aCrkGrow.Add(CSng(vTempName))
                 Else
                     bFRead = False
                     MessageBox.Show("Please check your file.", "File Error", MessageBoxButtons.OK, MessageBoxIcon.Warning)
@@ -170,7 +171,7 @@ Partial Public Class clsFileIORead
             If bFRead Then
                 Input(iFNum, vTempName)
                 If IsNumeric(vTempName) Then
-                    aCrkGrow.Add(CSng(vTempName))
+                    nCycleData.Add(CSng(vTempName))
                 Else
                     bFRead = False
                     MessageBox.Show("Please check your file.", "File Error", MessageBoxButtons.OK, MessageBoxIcon.Warning)

@@ -980,7 +980,7 @@ Public Class clsTabFtg
             gclsFracTab.iFRACUnits = 0
             form.cboFracUnits.SelectedIndex = 0
             Me.sUnits = "mm"
-            gclsFracTab.sUnits = "mm"
+            gclsFracTab.sUnits = "MPa"
         Else
             Me.iFTGUnits = 1
             gclsFracTab.iFRACUnits = 1

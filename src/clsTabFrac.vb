@@ -2335,8 +2335,8 @@ Public Class clsTabFrac
         Try
             With gclsFracTab
                 ' reset the results to original dim
-                md_aDepth = mdPSF_Origa
-                md_cLength = mdPSF_Origc
+                md_aDepth = CType(mdPSF_Origa.Clone, Double())
+                md_cLength = CType(mdPSF_Origc.Clone, Double())
                 ' In batch mode the saved originals are used as they are, with no display-to-SI
                 ' scaling.
                 If Not gbBatchmode Then
@@ -2448,9 +2448,11 @@ Public Class clsTabFrac
             FracFirstRunCheck()     'Do first loop operations
             Set_a_c_Calcs()     'Make sure all a/c values are all set for the given geometry option
 
-            ' A value of 2 means the node loop was restarted, so the variable checks are skipped
-            ' on this pass.
-            If miContinueLoop = 2 Then Exit Sub
+            ' A value of 2 means the run was cancelled in the case dialog.
+            If miContinueLoop = 2 Then
+                bFracContinue = False
+                Exit Sub
+            End If
 
             CheckFracVars(bFracContinue)    'Ensure variables are set with appropriate values, ready for calculations
         End With

@@ -100,8 +100,7 @@ Public Class frmGeometry
             End If
         Next
         SaveGeometry()
-        SaveVals()
-        Me.Close()
+        If SaveVals() Then Me.Close()
     End Sub
 
     ''' <summary>
@@ -132,7 +131,7 @@ Public Class frmGeometry
     ''' whole length a of an edge flaw; a is half the width 2a of an embedded flaw, whose
     ''' effective thickness is 2 (a + p) in SI.
     ''' </summary>
-    Protected Overridable Sub SaveVals()
+    Protected Overridable Function SaveVals() As Boolean
         With gclsFtgTab
             .f_a_depth = If(.iFlawType = 3, .f_aDepthForm / 2, .f_aDepthForm)
             .f_c_length = If(.iFlawType = 4, .f_cLengthForm, .f_cLengthForm / 2)
@@ -145,7 +144,8 @@ Public Class frmGeometry
         gclsFracTab.ResetFracChart()
         gclsFracTab.ResetFracTabResults()
         frmMain.cmdFtgMtl.Enabled = True
-    End Sub
+        Return True
+    End Function
 
     Private Sub cmdCancel_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdCancel.Click
         Me.Close()

@@ -1318,7 +1318,7 @@ Partial Class frmMain
         Me.cboFracForm.BackColor = System.Drawing.SystemColors.Window
         Me.cboFracForm.Cursor = System.Windows.Forms.Cursors.Default
         Me.cboFracForm.ForeColor = System.Drawing.SystemColors.WindowText
-        Me.cboFracForm.Items.AddRange(New Object() {"BS 7910 Level 2A", "BS 7910 Level 2B", "Brittle Fracture", "PRCI NG18", "API RP 579 Level 3A", "API RP 579 Level 3B", "CSA Z662-03 Annex K", "ModLnSec"})
+        Me.cboFracForm.Items.AddRange(New Object() {"BS 7910 Level 2A", "BS 7910 Level 2B", "PRCI NG18", "API RP 579 Level 3A", "API RP 579 Level 3B", "CSA Z662-03 Annex K", "ModLnSec"})
         Me.cboFracForm.Location = New System.Drawing.Point(168, 24)
         Me.cboFracForm.Name = "cboFracForm"
         Me.cboFracForm.RightToLeft = System.Windows.Forms.RightToLeft.No

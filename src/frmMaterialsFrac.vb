@@ -1086,15 +1086,17 @@ Public Class frmMaterialsFrac
                 bContinue = MtlErrorMsg(sErrMsg)
             End If
         End If
+        ' The limit table has the columns of GetMtlLmts (6 CVN area, 7 CVN), one below these
+        ' constants.
         If bContinue = True Then
-            If gclsFracTab.fNG18CVNArea < dMtlLmts(1, CVNA) Or gclsFracTab.fNG18CVNArea > dMtlLmts(2, CVNA) Then
-                sErrMsg = "CVN Area must be greater than " & dMtlLmts(1, CVNA) & " and less than " & dMtlLmts(2, CVNA) & "! Please reenter a value."
+            If gclsFracTab.fNG18CVNArea < dMtlLmts(1, CVNA - 1) Or gclsFracTab.fNG18CVNArea > dMtlLmts(2, CVNA - 1) Then
+                sErrMsg = "CVN Area must be greater than " & dMtlLmts(1, CVNA - 1) & " and less than " & dMtlLmts(2, CVNA - 1) & "! Please reenter a value."
                 bContinue = MtlErrorMsg(sErrMsg)
             End If
         End If
         If bContinue = True Then
-            If gclsFracTab.fNG18CVN < dMtlLmts(1, CVN) Or gclsFracTab.fNG18CVN > dMtlLmts(2, CVN) Then
-                sErrMsg = "CVN must be greater than " & dMtlLmts(1, CVN) & " and less than " & dMtlLmts(2, CVN) & "! Please reenter a value."
+            If gclsFracTab.fNG18CVN < dMtlLmts(1, CVN - 1) Or gclsFracTab.fNG18CVN > dMtlLmts(2, CVN - 1) Then
+                sErrMsg = "CVN must be greater than " & dMtlLmts(1, CVN - 1) & " and less than " & dMtlLmts(2, CVN - 1) & "! Please reenter a value."
                 bContinue = MtlErrorMsg(sErrMsg)
             End If
         End If

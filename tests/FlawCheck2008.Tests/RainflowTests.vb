@@ -25,6 +25,7 @@ Public Class RainflowTests
     <Fact>
     Public Sub UnitsAndLoadTypeSetLabelsAndOtherAsksAFactor()
         Ui.Run(Sub()
+                   Ui.Main.tabFlawCheck.SelectedIndex = 0
                    Dim m = Ui.Main
                    m.cboUnitsLoad.SelectedIndex = 1
                    Assert.Equal("Pressure (psi)", m.cboTypeLoad.Items(1))
@@ -100,6 +101,7 @@ Public Class RainflowTests
     Public Sub SeverityIndicatorGivesAnnualSNDamage()
         Dim csv = History()
         Ui.Run(Sub()
+                   Ui.Main.tabFlawCheck.SelectedIndex = 0
                    Ui.Main.cboUnitsLoad.SelectedIndex = 0
                    Ui.Main.cboTypeLoad.SelectedIndex = 0
                    Ui.Main.cmdRainNew.PerformClick()
@@ -134,6 +136,7 @@ Public Class RainflowTests
     Public Sub SeverityDefaultsShowInImperialUnits()
         Dim thick As String = "", ys As String = ""
         Ui.Run(Sub()
+                   Ui.Main.tabFlawCheck.SelectedIndex = 0
                    Ui.Main.cboUnitsLoad.SelectedIndex = 1
                    Ui.Main.chkLoadQYC.Checked = True
                End Sub,
@@ -218,6 +221,7 @@ Public Class RainflowTests
     Public Sub SeverityDialogKeepsSNTransferFunctionsForPressure()
         Dim depthShown As String = "", memBack As String = ""
         Ui.Run(Sub()
+                   Ui.Main.tabFlawCheck.SelectedIndex = 0
                    Ui.Main.cboUnitsLoad.SelectedIndex = 0
                    Ui.Main.cboTypeLoad.SelectedIndex = 1
                    Ui.Main.chkLoadQYC.Checked = True

@@ -123,6 +123,12 @@ Public Module Ui
         Throw New InvalidOperationException("No button " & caption & " on " & f.Text)
     End Sub
 
+    ''' <summary>A left click on the control, as its MouseUp handlers see it.</summary>
+    Public Sub MouseClick(ByVal c As Control)
+        If TypeOf c Is RadioButton Then DirectCast(c, RadioButton).Checked = True
+        GetType(Control).GetMethod("OnMouseUp", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(c, {New MouseEventArgs(MouseButtons.Left, 1, 1, 1, 0)})
+    End Sub
+
     Public Function AllControls(ByVal parent As Control) As IEnumerable(Of Control)
         Dim list As New List(Of Control)
         For Each c As Control In parent.Controls
