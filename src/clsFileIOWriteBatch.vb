@@ -162,10 +162,11 @@ Public Class clsFileIOWriteBatch
 
 		With gclsFtgTab
 			' This is the ratio of the Miner limit to the time to failure. Example: limit 1, mfTTF
-			' 50, fTimeLimit 20, mf_CycleRes(1) 1e6 gives ratio 0.02, cycles 2.0E+04 and a
-			' returned value of 0.4. Callers here only call it when mfTTF exceeds fTimeLimit.
+			' 50, fTimeLimit 20, mf_CycleRes(1) 1e6 gives ratio 0.02, cycles 4.0E+05 at the time
+			' limit and a returned value of 0.4. Callers here only call it when mfTTF exceeds
+			' fTimeLimit.
 			CNRtemp = .fMinersLmt / .mfTTF
-			fCycles = CNRtemp * .mf_CycleRes(1)
+			fCycles = .mf_CycleRes(1) * .fTimeLimit / .mfTTF
 			fNewTime = CNRtemp * .fTimeLimit
 		End With
 
@@ -633,12 +634,12 @@ Public Class clsFileIOWriteBatch
 			If sMode = "" Then sMode = gclsFracTab.msBatchQA
 		Else
 			If iAType = 1 Then
-				' Life is in days. Fatigue-only cases are labelled by whether they end before 200
-				' years.
-				If gclsFtgTab.mfLife(gclsFtgTab.mfCnt - 1) / 365 < 200 Then
+				' Life is in days. Fatigue-only cases are labelled by whether they end before the
+				' time limit.
+				If gclsFtgTab.mfLife(gclsFtgTab.mfCnt - 1) / 365 < gclsFtgTab.fTimeLimit Then
 					sMode = "Fatigue"
 				Else
-					sMode = "200 yrs"
+					sMode = gclsFtgTab.fTimeLimit & " yrs"
 				End If
 			ElseIf iAType = 2 Or iAType = 3 Or iAType = 5 Or iAType = 6 Then
 				' A safety factor below 1 counts as failure.

@@ -335,9 +335,9 @@ Partial Public Class clsTabReport
 		Dim iStart, iLen As Integer
 		Dim sTitle As String
 		
-		' The title is the file name after the last backslash, so "dir\run.bch" gives "run.bch".
-		' With no backslash, InStrRev gives 0 and the whole path is kept.
-		iStart = InStrRev(msRptBCHFile, "\")
+		' The title is the file name after the last path separator, so "dir\run.bch" gives "run.bch".
+		' With no separator, InStrRev gives 0 and the whole path is kept.
+		iStart = InStrRev(msRptBCHFile, IO.Path.DirectorySeparatorChar)
 		iLen = Len(msRptBCHFile)
 		sTitle = VB.Right(msRptBCHFile, iLen - iStart)
 		mvDummy = vbLf & "Batch Summary File: " & sTitle & vbLf

@@ -204,7 +204,7 @@ Partial Public Class clsTabReport
 		mvDummy = sTabs(0) & vbTab & sBatchLbls(5) & vbTab & vbTab & sBatchLbls(6) & vbTab & sBatchLbls(7) & vbLf
 		frmMain.rtfSumReport.AppendText(mvDummy)
 		For i = 1 To iMaxFlawNum
-			mvDummy = Trim(sBatchStrs(1, i)) & sTabs(i) & Trim(sBatchStrs(4, i)) & sTabCompen(i) & Trim(fBatchSngs(2, i)) + vbTab + vbTab + Trim(fBatchSngs(7, i)) + vbLf
+			mvDummy = Trim(sBatchStrs(1, i)) & sTabs(i) & Trim(sBatchStrs(4, i)) & sTabCompen(i) & Trim(fBatchSngs(2, i)) + vbTab + vbTab + Trim(fBatchSngs(3, i)) + vbLf
 			frmMain.rtfSumReport.AppendText(mvDummy)
 		Next i
 		mvDummy = vbLf
@@ -272,7 +272,7 @@ Partial Public Class clsTabReport
 		For i = 1 To iMaxFlawNum
 			' CSng throws if column 7 is not numeric text in the current culture.
 			chAvgUss = CSng(sBatchStrs(7, i))
-			mvDummy = Trim(sBatchStrs(1, i)) & vbTab & sTabs(i) & Trim(fBatchSngs(9, i)) & vbTab & vbTab & vbTab & vbTab & vbTab & chAvgUss.ToString("## ##0") & vbLf
+			mvDummy = Trim(sBatchStrs(1, i)) & vbTab & sTabs(i) & Trim(fBatchSngs(9, i)) & vbTab & vbTab & vbTab & vbTab & vbTab & CStr(chAvgUss) & vbLf
 			frmMain.rtfSumReport.AppendText(mvDummy)
 		Next i
 

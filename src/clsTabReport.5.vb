@@ -122,13 +122,14 @@ Partial Public Class clsTabReport
         End With
     End Sub
     Public Sub CMDSummaryFrac()
+        Dim bInsertFile As Boolean = True
         ' Module code 4 marks this call as coming from the fracture summary.
         miModule = 4
-        OpenReportFile(True)
-        If mbFRead = True Then
+        OpenReportFile(bInsertFile)
+        If bInsertFile = True Then
             mbFRead = True
-            ' The report is written only when OpenReportFile left mbFRead True, and the backup is
-            ' taken after the text is in place.
+            ' The report is written only when a file was chosen, and the backup is taken after
+            ' the text is in place.
             FileToRichText()
             frmMain.Backup()
 

@@ -147,9 +147,9 @@ Public Class frmBatch
             sFullPath = OpenFileDialogObject.FileName
 
             iFileLen = Len(sFullPath)
-            iSlashLoc = InStrRev(sFullPath, "\")
+            iSlashLoc = InStrRev(sFullPath, IO.Path.DirectorySeparatorChar)
 
-            ' InStrRev is 1-based, so the path keeps its trailing backslash. "C:\data\run1.csv"
+            ' InStrRev is 1-based, so the path keeps its trailing separator. "C:\data\run1.csv"
             ' gives 8, making msBatchPath "C:\data\" and msBatchFName "run1" below, so the summary
             ' file is "C:\data\run1_Summary.bch".
             msBatchPath = sFullPath.Substring(0, iSlashLoc)
@@ -173,7 +173,7 @@ Public Class frmBatch
                 txtBatchFile.Text = OpenFileDialogObject.FileName
 
                 iFileLen = Len(OpenFileDialogObject.FileName)
-                iSlashLoc = InStrRev(OpenFileDialogObject.FileName, "\")
+                iSlashLoc = InStrRev(OpenFileDialogObject.FileName, IO.Path.DirectorySeparatorChar)
 
                 msBatchFName = OpenFileDialogObject.FileName.Substring(iSlashLoc)
                 msBatchFName = msBatchFName.Substring(0, msBatchFName.Length - 4)

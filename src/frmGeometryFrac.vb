@@ -90,6 +90,11 @@ Public Class frmGeometryFrac
             ReDim .md_aDepth(n)
             ReDim .md_cLength(n)
             .Reset_a_c_FormVals()
+            ' NG18 takes its sizes from the form in the run, but the checks before it read these.
+            If .iFracGeoOpts = 0 And (giFracForm = 2 Or giFracForm = 6) Then
+                .md_aDepth(1) = .f_aFracFrm
+                .md_cLength(1) = .f_cFracFrm / 2
+            End If
             .mdPSF_Origa = DirectCast(.md_aDepth.Clone, Double())
             .mdPSF_Origc = DirectCast(.md_cLength.Clone, Double())
             ' An embedded flaw of height 2a at ligament p: teff = 2 (a + p).

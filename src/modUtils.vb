@@ -413,6 +413,8 @@ Module modUtils
 
         Dim iVimesToPaste As Int32
 
+        ' The clipboard takes no empty text, and there is nothing to paste.
+        If CStr(line) = "" Then Exit Sub
         My.Computer.Clipboard.Clear()
         My.Computer.Clipboard.SetText(CStr(line))
 

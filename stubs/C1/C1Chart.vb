@@ -47,10 +47,14 @@ Namespace Global.C1.Win.C1ChartBase
             Return bmp
         End Function
 
-        ''' <summary>Puts the chart's picture on the clipboard.</summary>
+        ''' <summary>
+        ''' Puts the chart's picture on the clipboard, as rich text: Mono's clipboard does not hand
+        ''' a bitmap back and its RichTextBox pastes only text and rich text.
+        ''' </summary>
         Public Sub SaveImage(ByVal imgFmt As ImageFormat)
-            Using bmp As Bitmap = Picture()
-                Clipboard.SetImage(bmp)
+            Using bmp As Bitmap = Picture(), ms As New System.IO.MemoryStream
+                bmp.Save(ms, ImageFormat.Png)
+                Clipboard.SetData(DataFormats.Rtf, "{\rtf1{\pict\pngblip " & BitConverter.ToString(ms.ToArray()).Replace("-", "") & "}}")
             End Using
         End Sub
 

@@ -130,6 +130,8 @@ Public Class FractureTests
             If c.Pipe Then
                 ChooseCase(c.Form, 0, 0, 0, If(c.Form = 5, -1, 0), If(c.Form = 5, 0, -1), -1)
                 Geometry("120", Sub(f) f.cmdOK.PerformClick())
+                ' The run checks these sizes before NG18 sets its own, also when NG18 comes first.
+                Ui.Run(Sub() Assert.Equal(15.0, modGlobalVars.gclsFracTab.md_cLength(1)))
                 Material()
                 PipePressure("5000")
             Else
