@@ -48,9 +48,9 @@ Public Class clsRndNumGen
         ' as each row's second column.
         numsides = rndnum1.GetHashCode
         sngRndNum = numsides / Int32.MaxValue
-        ' Remainder lies in 0..67108863, so dividing by 67108863 lets both 0 and 1 occur: 67108863
-        ' gives 1.0.
-        sngRndNum = (numsides Mod 67108864) / 67108863
+        ' The low 26 bits lie in 0..67108863, so dividing by 67108863 lets both 0 and 1 occur:
+        ' 67108863 gives 1.0. Masking keeps a negative hash (Mono gives them) inside that range.
+        sngRndNum = (numsides And 67108863) / 67108863
         Return sngRndNum 'OK output between 0 adn 1 & can be 1 or 0 as well as a full floating pt number
     End Function
 

@@ -1415,7 +1415,7 @@ Public Class clsCalcProb
                     Dim dMeanc As Double
                     Dim dStdDevc As Double
 
-                    dMeanc = Math.Log(dMean - (0.5 * Math.Log(1 + (fStdDev * fStdDev) / (dMean * dMean))))
+                    dMeanc = Math.Log(dMean) - (0.5 * Math.Log(1 + (fStdDev * fStdDev) / (dMean * dMean)))
                     ' This is sqrt(ln(1 + (sd/mean)^2)); a ratio of 0.5 gives sqrt(ln 1.25) =
                     ' 0.4724.
                     dStdDevc = (Math.Log(1 + (fStdDev * fStdDev) / (dMean * dMean))) ^ 0.5

@@ -325,10 +325,10 @@ EndSub:
                     End If
                 Case 16
                     gutLOADBatch(iNumFilesPerCaseName).sFilePath = CStr(vNextData)
-                    ' The trailing path separator lets ChkBatchLoadVars join path and filename by plain
+                    ' The trailing backslash lets ChkBatchLoadVars join path and filename by plain
                     ' concatenation.
-                    If Right(gutLOADBatch(iNumFilesPerCaseName).sFilePath, 1) <> IO.Path.DirectorySeparatorChar Then _
-                        gutLOADBatch(iNumFilesPerCaseName).sFilePath = gutLOADBatch(iNumFilesPerCaseName).sFilePath & IO.Path.DirectorySeparatorChar
+                    If Right(gutLOADBatch(iNumFilesPerCaseName).sFilePath, 1) <> "\" Then _
+                        gutLOADBatch(iNumFilesPerCaseName).sFilePath = gutLOADBatch(iNumFilesPerCaseName).sFilePath & "\"
                 Case 17
                     ' An empty cell gives that case no file on this row, so cases can list
                     ' different numbers of files.

@@ -50,4 +50,12 @@ Partial Public Class frmMain
         frmBatch.Dispose()
     End Sub
 
+    ''' <summary>
+    ''' The module reaches its own controls as frmProbabilistic, so the default instance is shown.
+    ''' </summary>
+    Private Sub cmdProbabalistic_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdProbabalistic.Click
+        frmProbabilistic.ShowDialog(Me)
+        frmProbabilistic.Dispose()
+    End Sub
+
 End Class

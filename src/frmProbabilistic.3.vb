@@ -41,6 +41,7 @@ Partial Public Class frmProbabilistic
         ' object must exist before UpdateTabs, because every Update routine reads mclsData.
         gbBatchmode = True
         mclsData = New clsProbDefData()
+        mclsCalcProb = New clsCalcProb()
         Me.HelpButton = True
         Call UpdateTabs()
 
@@ -287,9 +288,9 @@ Partial Public Class frmProbabilistic
         ' The array has eleven slots, indices 0 to 10.
         Dim sPicPaths(10) As String
 
-        ' Pictures load from a BMPs folder beside the executable. Image.FromFile throws if a file
+        ' Pictures load from a BMPs folder beside the program. Image.FromFile throws if a file
         ' is missing, and the exception leaves this method.
-        sPic = Application.StartupPath & "\BMPs\"
+        sPic = IO.Path.Combine(My.Application.Info.DirectoryPath, "BMPs") & IO.Path.DirectorySeparatorChar
         sPicPaths(0) = sPic & "CS_Ax_External_Surface_Flaw.BMP"
         sPicPaths(1) = sPic & "CS_Ax_Internal_Surface_Flaw.BMP"
         sPicPaths(2) = sPic & "CS_Ax_Through_Flaw.BMP"

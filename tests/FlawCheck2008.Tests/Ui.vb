@@ -13,6 +13,7 @@ Public Module Ui
     Private mPosted As Boolean
     Private mStart As DateTime
     Private mStuck As String
+    Private mError As Exception
     Private mTimer As Windows.Forms.Timer
     ''' <summary>Texts of the message boxes seen during the last Run.</summary>
     Public ReadOnly Messages As New List(Of String)
@@ -56,6 +57,7 @@ Public Module Ui
                               mPosted = False
                               mStart = DateTime.Now
                               mStuck = Nothing
+                              mError = Nothing
                               If mTimer Is Nothing Then
                                   mTimer = New Windows.Forms.Timer With {.Interval = 50}
                                   AddHandler mTimer.Tick, AddressOf Tick
@@ -64,6 +66,7 @@ Public Module Ui
                               Dim m As frmMain = Main
                               action()
                               Application.DoEvents()
+                              If mError IsNot Nothing Then Throw New Exception("an answer failed", mError)
                               If mStuck IsNot Nothing Then Throw New TimeoutException("no answer for " & mStuck)
                               If mAnswers.Count > 0 Then Throw New InvalidOperationException(mAnswers.Count & " expected form(s) did not open")
                           Catch ex As Exception
@@ -103,7 +106,13 @@ Public Module Ui
         mPosted = True
         f.BeginInvoke(New MethodInvoker(Sub()
                                             mPosted = False
-                                            act(f)
+                                            Try
+                                                act(f)
+                                            Catch ex As Exception
+                                                ' The step fails with this, after its forms are closed.
+                                                If mError Is Nothing Then mError = ex
+                                                mStart = DateTime.MinValue
+                                            End Try
                                         End Sub))
     End Sub
 
