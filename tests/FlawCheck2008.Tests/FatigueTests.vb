@@ -9,15 +9,7 @@ Public Class FatigueTests
         File.WriteAllText(csv, "Stress history" & vbCrLf & "1/1/2010 0:00,20" & vbCrLf & "1/2/2010 0:00,90" & vbCrLf & "8" & vbCrLf &
             "1/1/2010 0:00,20" & vbCrLf & "1/1/2010 3:00,80" & vbCrLf & "1/1/2010 6:00,40" & vbCrLf & "1/1/2010 9:00,100" & vbCrLf &
             "1/1/2010 12:00,20" & vbCrLf & "1/1/2010 15:00,70" & vbCrLf & "1/1/2010 18:00,30" & vbCrLf & "1/2/2010 0:00,90" & vbCrLf)
-        Ui.Run(Sub()
-                   Ui.Main.tabFlawCheck.SelectedIndex = 0
-                   Ui.Main.cboUnitsLoad.SelectedIndex = 0
-                   Ui.Main.cboTypeLoad.SelectedIndex = 0
-                   Ui.Main.cmdRainNew.PerformClick()
-               End Sub,
-               OnForm(Of frmRainflow_New)(Sub(f) f.cmdSelect.PerformClick()),
-               OnFileDialog(csv),
-               OnForm(Of frmRainflow_New)(Sub(f) f.cmdRain.PerformClick()))
+        RainflowTests.CountNew(csv, 0)
         RainflowTests.SaveCount(dir, "s")
         Return Path.Combine(dir, "s.spm")
     End Function

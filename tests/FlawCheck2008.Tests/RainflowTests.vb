@@ -9,12 +9,12 @@ Public Class RainflowTests
         Return f
     End Function
 
-    ''' <summary>Counts the example history through the New dialog (R2).</summary>
-    Friend Shared Sub CountNew(ByVal csv As String)
+    ''' <summary>Counts a metric history through the New dialog (R2), by default as pressures (load type 1).</summary>
+    Friend Shared Sub CountNew(ByVal csv As String, Optional ByVal loadType As Integer = 1)
         Ui.Run(Sub()
                    Ui.Main.tabFlawCheck.SelectedIndex = 0
                    Ui.Main.cboUnitsLoad.SelectedIndex = 0
-                   Ui.Main.cboTypeLoad.SelectedIndex = 1
+                   Ui.Main.cboTypeLoad.SelectedIndex = loadType
                    Ui.Main.cmdRainNew.PerformClick()
                End Sub,
                OnForm(Of frmRainflow_New)(Sub(f) f.cmdSelect.PerformClick()),
