@@ -8,9 +8,7 @@ Public Class StartTests
                    Assert.Equal(4, m.tabFlawCheck.TabPages.Count)
                    Assert.NotNull(modGlobalVars.gclsRainTab)
                    Assert.NotNull(modGlobalVars.gclsReportTab)
-                   Assert.Equal(0, m.cboUnitsLoad.SelectedIndex)
-                   Assert.Equal(0, m.cboFtgForm.SelectedIndex)
-                   Assert.Equal(0, m.cboFracForm.SelectedIndex)
+                   Assert.Equal({0, 0, 0}, Ui.StartIndexes)
                    Assert.True(m.cboTypeLoad.Items.Count > 0)
                End Sub)
     End Sub

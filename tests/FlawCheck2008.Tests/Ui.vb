@@ -17,6 +17,8 @@ Public Module Ui
     Private mTimer As Windows.Forms.Timer
     ''' <summary>Texts of the message boxes seen during the last Run.</summary>
     Public ReadOnly Messages As New List(Of String)
+    ''' <summary>The units, fatigue method and fracture method combo indexes right after the start.</summary>
+    Public StartIndexes As Integer()
 
     ''' <summary>What to do with a form the step opens.</summary>
     Public Class Answer
@@ -30,7 +32,11 @@ Public Module Ui
             ' Default form instances belong to the thread that asks for them.
             If Thread.CurrentThread IsNot mThread Then Throw New InvalidOperationException("Ui.Main is used only inside Ui.Run")
             Dim f As frmMain = FlawCheck2008.My.MyProject.Forms.frmMain
-            If Not f.Visible Then f.Show()
+            If Not f.Visible Then
+                f.Show()
+                ' Tests share the window, so what the start set is kept for the start test.
+                If StartIndexes Is Nothing Then StartIndexes = {f.cboUnitsLoad.SelectedIndex, f.cboFtgForm.SelectedIndex, f.cboFracForm.SelectedIndex}
+            End If
             Return f
         End Get
     End Property
