@@ -24,6 +24,9 @@ Partial Public Class clsCalcBS79102A
             .mfCnt = mfCnt
             .md_aDepth = gd_aDepth
             .md_cLength = md_cLength
+            ' The embedded flaw routines read the sizes from the growth lists also in a fracture run.
+            .md_alaDepth = New System.Collections.ArrayList(gd_aDepth)
+            .md_alcLength = New System.Collections.ArrayList(md_cLength)
             .mf_atRatio = mf_atRatio
             .mf_acRatio = mf_acRatio
             .mf_ateff = mf_ateff

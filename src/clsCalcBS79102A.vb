@@ -857,12 +857,25 @@ Partial Public Class clsCalcBS79102A
     ''' reads the node through it.
     ''' </summary>
     Public Sub RunFracture(ByRef lFracLoop As Integer, ByRef bButtChart As Boolean, ByRef bContinue As Boolean)
+        Dim lFirstNode As Integer = lFracLoop
 
         For miCurrNode = lFracLoop To miNodeCount
             mbFracCalced = True
             Cursor.Current = Cursors.WaitCursor
             gbEmbedToSurface = False
             gbFracFTGCalc = False
+            ' RevertPSF undid the factors after the case before, so a later case of this run
+            ' takes them again as the first did.
+            If miCurrNode > lFirstNode And (giFracForm = 0 Or giFracForm = 3) And mbPSF Then
+                gclsFracTab.SetPSF()
+                gd_aDepth = gclsFracTab.md_aDepth
+                mgd_aDepth = gd_aDepth
+                md_cLength = gclsFracTab.md_cLength
+                mfYs = gclsFracTab.fYs
+                mfYsWM = gclsFracTab.fYsWM
+                mdCTOD = gclsFracTab.dCTOD
+                mdCTODWM = gclsFracTab.dCTODWM
+            End If
             SetStressVars()
 
             If miFracGeoOpts = 0 Then

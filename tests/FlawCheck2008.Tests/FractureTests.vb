@@ -116,6 +116,32 @@ Public Class FractureTests
                End Sub)
     End Sub
 
+    ''' <summary>C7 and C9 (2A): an embedded flaw 2a = 3, 2c = 30 at p = 3 in a plate gives its Kr and Lr, on screen and in the .fr1.</summary>
+    <Fact>
+    Public Sub EmbeddedFlawGivesKrAndLr()
+        Dim fr1 = Path.Combine(RainflowTests.Folder("fracembed"), "e.fr1")
+        ChooseCase(0, 1, -1, 2, 0, -1, 1)
+        Geometry("", Sub(f)
+                         f.txtEmbedDepthp.Text = "3"
+                         f.cmdOK.PerformClick()
+                     End Sub)
+        Material()
+        PlateStress("200")
+        Run()
+        Assert.Empty(Ui.Messages)
+        Dim lrKr As String = Nothing
+        Ui.Run(Sub()
+                   Dim t = modGlobalVars.gclsFracTab
+                   Assert.True(t.mf_LrRes(1) > 0 And t.mf_DelrRes(1) > 0)
+                   lrKr = """" & Math.Round(t.mf_LrRes(1), 3) & """,""" & Math.Round(t.mf_DelrRes(1), 3) & """"
+                   Assert.Equal("The flaw size is ACCEPTABLE", Ui.Main.lblFracResult.Text)
+                   Ui.Main.cmdFracSave.PerformClick()
+               End Sub, OnFileDialog(fr1))
+        Dim row = File.ReadAllLines(fr1).Last()
+        Assert.StartsWith("""GeoOption1"",""3"",""30""", row)
+        Assert.Contains(lrKr, row)
+    End Sub
+
     ''' <summary>C7: every method gives its result labels for a case it accepts.</summary>
     <Fact>
     Public Sub EveryMethodRunsACase()
@@ -245,6 +271,35 @@ Public Class FractureTests
         Assert.Empty(Ui.Messages)
         Assert.Equal(lr(0), lr(1), 4)
         Assert.True(lr(0) > 1.2 * 0.8447)
+    End Sub
+
+    ''' <summary>
+    ''' C5-C6: a depth factor of 1.2 on a = 6 with three equal stress cases, "Calculate All":
+    ''' each case is assessed at the factored depth (equal SIFs), and the .fr1 lists the given depth.
+    ''' </summary>
+    <Fact>
+    Public Sub PartialSafetyFactorsApplyToEachStressCase()
+        Dim dir = RainflowTests.Folder("fracpsfcases")
+        Dim sf = Path.Combine(dir, "cases.txt")
+        File.WriteAllText(sf, """A"",150,0,0,0,0,0" & vbCrLf & """B"",150,0,0,0,0,0" & vbCrLf & """C"",150,0,0,0,0,0" & vbCrLf)
+        ChooseCase(0, 1, -1, 0, 0, -1, 1)
+        Geometry("", Sub(f)
+                         f.txtaDepth.Text = "6"
+                         f.cmdOK.PerformClick()
+                     End Sub)
+        Material()
+        Ui.Run(Sub() Ui.Main.cmdFracFileStress.PerformClick(), OnFileDialog(sf))
+        Ui.Run(Sub() Ui.Main.cmdFracOpts.PerformClick(),
+               OnForm(Of frmFracOpts)(Sub(f)
+                                          f.chkPSF.Checked = True
+                                          f.txtPSFa.Text = "1.2"
+                                          f.cmdOK.PerformClick()
+                                      End Sub))
+        Run(OnForm(Of frmDlgFtgLoopInfo)(Sub(f) f.cmdRunAll.PerformClick()))
+        Ui.Run(Sub() Ui.Main.cmdFracSave.PerformClick(), OnFileDialog(Path.Combine(dir, "p.fr1")))
+        Assert.Empty(Ui.Messages)
+        Dim rows = File.ReadAllLines(Path.Combine(dir, "p.fr1")).Reverse().Take(3).Select(Function(l) l.Split(","c)).ToArray()
+        Assert.All(rows, Sub(r) Assert.Equal({"""6""", rows(2)(4)}, {r(1), r(4)}))
     End Sub
 
     ''' <summary>
