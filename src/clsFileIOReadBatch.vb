@@ -86,8 +86,9 @@ Public Class clsFileIOReadBatch
                     ' read it as the case index; miNumLd + 1 is the 1-based column number used in
                     ' their messages.
                     For miNumLd = 0 To UBound(gutLOADBatch)
-                        ' A failed case ends the checks at once and skips the remaining cases.
-                        If Not ChkBatchLoadVars(miNumLd + 1) Then GoTo EndSub
+                        ' A failed case ends the checks at once and skips the remaining cases;
+                        ' the file is refused and Run stays disabled.
+                        If Not ChkBatchLoadVars(miNumLd + 1) Then frmBatch.cmdExecute.Enabled = False : Return False
                     Next
                     Exit Do
                 Else

@@ -650,10 +650,9 @@ Public Class clsFileIOWriteBatch
 				End If
 			ElseIf iAType = 4 Then
 
-				iEndDepth = gclsFracTab.md_aDepth.GetUpperBound(0)
-				' An NG18 case fails when the step count stops before the last depth row. The
-				' combined types below allow one row less.
-				If gclsFracTab.mfCnt < iEndDepth Then
+				' A single NG18 flaw has no growth steps to count: it fails when its failure
+				' pressure is not above the applied pressure, as each step of the combined types does.
+				If gclsFracTab.mfNG18FinFailP <= gclsFracTab.fMaxPressureForm Then
 					sMode = "Failure"
 				Else
 					sMode = "No Failure"

@@ -205,7 +205,8 @@ Partial Public Class clsTabReport
 
     ''' <summary>
     ''' The SIF units line in mvDummy, the results heading, one field of twelve column titles and
-    ''' a row of twelve fields per case, written as two tables. The case names and the ratios
+    ''' a row of twelve fields per case (ten, the last a QA comment, for a batch row that could not
+    ''' be assessed), written as two tables. The case names and the ratios
     ''' are kept for the failure chart.
     ''' </summary>
     Private Sub WriteFr1OrFr2_314(ByVal iFNum As Short)
@@ -227,8 +228,11 @@ Partial Public Class clsTabReport
             iCase = 0
             Do Until EOF(iFNum)
                 iCase = iCase + 1
+                ReDim sRow(11)
                 For i = 0 To 11
                     Input(iFNum, sRow(i))
+                    ' A batch row that could not be assessed ends with its QA comment in place of the time.
+                    If i = 9 And Not IsNumeric(sRow(i)) Then Exit For
                 Next i
                 ReDim Preserve .msCaseName(iCase), .mf_LrRes(iCase), .mf_DelrRes(iCase), .mfFailLineRes(iCase)
                 .msCaseName(iCase) = sRow(0)

@@ -2381,9 +2381,10 @@ Public Class frmFinalResultsGraph
                         .md_aDepthFrac(1) = CSng(.mf_aDepthFrac(1))
                     End If
 
-                    SetBS7910ChartValsFtg(.iFlawType, .iUnitsFrac, fPlotLr, fPlotDelr, .iFracGeoOpts, mfDelr(1), mfLr(1), .mfLrmax, .mfPlotDelrLine, .mfPlotDelrLine, .msFracStatus,
+                    ' A .fr1 holds single-flaw results: its own FAD and point, whatever the fracture tab ran last.
+                    SetBS7910ChartValsFtg(.iFlawType, .iUnitsFrac, fPlotLr, fPlotDelr, 0, mfDelr(1), mfLr(1), .mfLrmax, .mfPlotDelrLine, .mfPlotDelrLine, .msFracStatus,
                                           .md_aDepthFrac, .md_cLenFrac, .mfLife, .fWallThickForm, lFAilLine, .mfCnt)
-                    FatiguePlotLine(1, False, chrtFinal)
+                    FracturePlotLine(chrtFinal)
                     chrtFinal.ChartGroups(0).ChartType = Chart2DTypeEnum.XYPlot 'disables 3d charting of the chart (not 2d charts)
                     chrtFinal.ChartGroups(0).Stacked = True
                     chrtFinal.ChartGroups(1).Use3D = False

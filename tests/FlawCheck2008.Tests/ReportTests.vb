@@ -147,15 +147,29 @@ Public Class ReportTests
         Assert.Equal(t, Text())
     End Sub
 
-    ''' <summary>P6: the FAD of the inserted failure file.</summary>
+    ''' <summary>P6: the FAD of the inserted failure file with its point (Lr 0.845, Kr 0.258), also after a critical-size run on the fracture tab.</summary>
     <Fact>
     Public Sub FailureChartIsAdded()
         Dim fr1 = FailureFile(RainflowTests.Folder("rptfrchart"))
+        FractureTests.ChooseCase(0, 1, -1, 0, 0, -1, 1)
+        FractureTests.Geometry("", Sub(f)
+                                       f.optGeoCritical.Checked = True
+                                       f.cmdOK.PerformClick()
+                                   End Sub)
+        FractureTests.Material()
+        FractureTests.PlateStress("200")
+        FractureTests.Run()
         Report(Function(m) m.cmdSumFrac, OnFileDialog(fr1))
         Dim points As New List(Of Integer)
-        Report(Function(m) m.cmdSumFracChrt, AddChart(points))
+        Dim point As Drawing.PointF
+        Report(Function(m) m.cmdSumFracChrt, OnForm(Of frmFinalResultsGraph)(Sub(f)
+                                                                                 point = CType(f.chrtFinal.ChartGroups(1).ChartData.SeriesList(0).PointData(0), Drawing.PointF)
+                                                                                 AddChart(points).Act(f)
+                                                                             End Sub))
         Assert.Empty(Ui.Messages)
         Assert.True(points(0) > 1)
+        Assert.Equal(0.845, point.X, 3)
+        Assert.Equal(0.258, point.Y, 3)
         Assert.EndsWith(vbLf & vbLf & vbLf, Text())
     End Sub
 
