@@ -1523,10 +1523,8 @@ Public Class clsCalcProb
                 If (.iFlawType = 3 Or .iFlawType = 1) Then
                     'a/c ratio is inputed for this crack
                     mBatchData.fLength = mBatchData.fDepth / mBatchData.fLength
-                Else
-                    'surface does not intersect anything -->length was given
-                    mBatchData.fLength = clsProbDefData.fLengthc
                 End If
+                ' Other flaw types drew the length itself, which stays.
 
             Else
                 'length was given - change to ratio

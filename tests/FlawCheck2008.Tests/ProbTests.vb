@@ -15,15 +15,16 @@ Public Class ProbTests
     End Sub
 
     ''' <summary>
-    ''' A fatigue problem "run" in dir: a = 3 mm normal (sd 0.3), a/2c = 0.1, in a 10 mm plate, Paris C
+    ''' A fatigue problem "run" in dir: a flaw of the given type (0 surface), a = 3 mm normal (sd 0.3),
+    ''' a/2c = 0.1, in a 10 mm plate, Paris C
     ''' lognormal (mean 5.21E-13, sd 1E-13), membrane transfer function 3 on the stress spectrum,
     ''' target failure probability 0.5 (no shift of the draws); then spm's file dialog.
     ''' </summary>
-    Private Shared Sub Define(ByVal f As frmProbabilistic, ByVal dir As String)
+    Private Shared Sub Define(ByVal f As frmProbabilistic, ByVal dir As String, Optional ByVal iFlawType As Integer = 0)
         f.radFtg.Checked = True
         f.cboUnits.SelectedIndex = 0
         f.cboSection.SelectedIndex = 1
-        f.cboFlawType.SelectedIndex = 0
+        f.cboFlawType.SelectedIndex = iFlawType
         f.cboLocation.SelectedIndex = 0
         Type(f.txtAnalysisName, "run")
         Type(f.txtFilePath, dir)
@@ -117,6 +118,26 @@ Public Class ProbTests
         Assert.InRange(c.Average(), 5.1E-13, 5.32E-13)
         Assert.True(CInt(sims) >= 40 And CInt(sims) < 5000, sims)
         Assert.StartsWith("COV achieved: ,", File.ReadAllLines(Path.Combine(dir, "run1.pfr"))(0))
+    End Sub
+
+    ''' <summary>Q2 and Q4: a through flaw's random length, Normal(20, 3), is the length each draw uses.</summary>
+    <Fact>
+    Public Sub RandomThroughFlawLengthIsDrawn()
+        Dim dir = RainflowTests.Folder("probthrough")
+        Dim spm = FatigueTests.StressSpectrum(dir)
+        Prob(Sub(f) Define(f, dir, 1), {OnFileDialog(spm),
+             OnForm(Of frmProbabilistic)(Sub(f)
+                                             f.tabProbability.SelectedIndex = 1
+                                             f.radProb_c.Checked = True
+                                             f.cboType_c.SelectedIndex = 0
+                                             f.txtMean_c.Text = "20"
+                                             f.txtStdDev_c.Text = "3"
+                                         End Sub)}.Concat(RunAndStop()).ToArray())
+        Assert.Empty(Ui.Messages)
+        Dim length = File.ReadAllLines(Path.Combine(dir, "run_Inp_1.csv")).Select(Function(l) Val(l.Split(","c)(11))).ToArray()
+        Assert.InRange(length.Average(), 19.8, 20.2)
+        Assert.InRange(Math.Sqrt(length.Select(Function(x) (x - 20) ^ 2).Average()), 2.8, 3.2)
+        Assert.True(File.Exists(Path.Combine(dir, "run1.pfr")))
     End Sub
 
     ''' <summary>Q5: the failure probability and life charts of a run, and its results file read back.</summary>
