@@ -1824,7 +1824,8 @@ Public Class clsTabRainflow
                 i = SeriesList.Count
             Loop
 
-            ReDim pts(iEndPoints)
+            ' Entries 1 to iEndPoints fill points 0 to iEndPoints - 1.
+            ReDim pts(iEndPoints - 1)
 
             pts(0).X = 0
             pts(0).Y = 0

@@ -1,8 +1,10 @@
 ' STAND-IN for the ComponentOne 2-D chart control (C1.Win.C1Chart) and its base class
 ' (C1.Win.C1ChartBase.baseChart), which no package registry serves. Written from FlawCheck2008's
 ' callers only: it keeps what the program writes, stores series points, works out automatic axis
-' limits from the data, and draws each series as a plain polyline (bars for a Bar chart) with the
-' header text. PrintChart and ShowProperties do nothing here (no printer, no property dialog).
+' limits from the data, and draws each series as a plain polyline (bars for a Bar chart), with its
+' points as markers when it has a symbol shape, under the header text; it redraws itself when its
+' data, chart type, axis limits or header change. PrintChart and ShowProperties do nothing here (no
+' printer, no property dialog).
 Imports System.ComponentModel
 Imports System.Drawing.Imaging
 
@@ -72,14 +74,16 @@ Namespace Global.C1.Win.C1Chart
         Inherits C1.Win.C1ChartBase.baseChart
 
         Public ReadOnly Property ChartArea As Area
-        Public ReadOnly Property ChartGroups As New ChartGroups
-        Public ReadOnly Property Header As New Title
-        Public ReadOnly Property Footer As New Title
+        Public ReadOnly Property ChartGroups As ChartGroups
+        Public ReadOnly Property Header As Title
+        Public ReadOnly Property Footer As New Title(Nothing)
         Public ReadOnly Property Legend As New Legend
         Public ReadOnly Property ChartLabels As New ChartLabels
 
         Public Sub New()
             ChartArea = New Area(Me)
+            ChartGroups = New ChartGroups(Me)
+            Header = New Title(Me)
         End Sub
 
         ''' <summary>No printer here: nothing is printed.</summary>
@@ -136,6 +140,18 @@ Namespace Global.C1.Win.C1Chart
                             g.DrawLines(pen, pts.ToArray())
                         End If
                     End Using
+                    If s.SymbolStyle.Shape <> SymbolShapeEnum.None Then
+                        Dim size As Single = Math.Max(3, s.SymbolStyle.Size)
+                        Using brush As New SolidBrush(If(s.SymbolStyle.Color.IsEmpty, col, s.SymbolStyle.Color))
+                            For Each p As PointF In pts
+                                If s.SymbolStyle.Shape = SymbolShapeEnum.Dot OrElse s.SymbolStyle.Shape = SymbolShapeEnum.Circle Then
+                                    g.FillEllipse(brush, p.X - size / 2, p.Y - size / 2, size, size)
+                                Else
+                                    g.FillRectangle(brush, p.X - size / 2, p.Y - size / 2, size, size)
+                                End If
+                            Next
+                        End Using
+                    End If
                 Next
             Next
             g.Restore(state)
@@ -189,6 +205,7 @@ Namespace Global.C1.Win.C1Chart
     Public Class Axis
         Private ReadOnly mChart As C1Chart, mKind As Integer
         Private mMin, mMax, mOrigin As Double
+        Private mAutoMin As Boolean = True, mAutoMax As Boolean = True, mLog As Boolean
 
         Friend Sub New(ByVal chart As C1Chart, ByVal kind As Integer)
             mChart = chart
@@ -227,14 +244,41 @@ Namespace Global.C1.Win.C1Chart
             End Set
         End Property
 
-        Public Property AutoMin As Boolean = True
-        Public Property AutoMax As Boolean = True
+        Public Property AutoMin As Boolean
+            Get
+                Return mAutoMin
+            End Get
+            Set(ByVal value As Boolean)
+                mAutoMin = value
+                mChart.Invalidate()
+            End Set
+        End Property
+
+        Public Property AutoMax As Boolean
+            Get
+                Return mAutoMax
+            End Get
+            Set(ByVal value As Boolean)
+                mAutoMax = value
+                mChart.Invalidate()
+            End Set
+        End Property
+
+        Public Property IsLogarithmic As Boolean
+            Get
+                Return mLog
+            End Get
+            Set(ByVal value As Boolean)
+                mLog = value
+                mChart.Invalidate()
+            End Set
+        End Property
+
         Public Property AutoOrigin As Boolean = True
         Public Property AutoMajor As Boolean = True
         Public Property AutoMinor As Boolean = True
         Public Property UnitMajor As Double
         Public Property UnitMinor As Double
-        Public Property IsLogarithmic As Boolean
         Public Property Visible As Boolean = True
         Public Property Text As String = ""
         Public Property AnnoFormat As FormatEnum
@@ -259,9 +303,10 @@ Namespace Global.C1.Win.C1Chart
 
     ''' <summary>Two groups; group 0 starts with one series.</summary>
     Public Class ChartGroups
-        Private ReadOnly mGroups As ChartGroup() = {New ChartGroup, New ChartGroup}
+        Private ReadOnly mGroups As ChartGroup()
 
-        Friend Sub New()
+        Friend Sub New(ByVal chart As C1Chart)
+            mGroups = {New ChartGroup(chart), New ChartGroup(chart)}
             mGroups(0).ChartData.SeriesList.AddNewSeries()
         End Sub
 
@@ -273,14 +318,35 @@ Namespace Global.C1.Win.C1Chart
     End Class
 
     Public Class ChartGroup
-        Public ReadOnly Property ChartData As New ChartData
+        Private ReadOnly mChart As C1Chart
+        Private mChartType As Chart2DTypeEnum
+        Public ReadOnly Property ChartData As ChartData
+
+        Friend Sub New(ByVal chart As C1Chart)
+            mChart = chart
+            ChartData = New ChartData(chart)
+        End Sub
+
         Public Property ChartType As Chart2DTypeEnum
+            Get
+                Return mChartType
+            End Get
+            Set(ByVal value As Chart2DTypeEnum)
+                mChartType = value
+                mChart.Invalidate()
+            End Set
+        End Property
+
         Public Property Stacked As Boolean
         Public Property Use3D As Boolean
     End Class
 
     Public Class ChartData
-        Public ReadOnly Property SeriesList As New ChartDataSeriesCollection
+        Public ReadOnly Property SeriesList As ChartDataSeriesCollection
+
+        Friend Sub New(ByVal chart As C1Chart)
+            SeriesList = New ChartDataSeriesCollection(chart)
+        End Sub
 
         Default Public ReadOnly Property Item(ByVal index As Integer) As ChartDataSeries
             Get
@@ -292,6 +358,11 @@ Namespace Global.C1.Win.C1Chart
     Public Class ChartDataSeriesCollection
         Implements IEnumerable(Of ChartDataSeries)
         Private ReadOnly mList As New List(Of ChartDataSeries)
+        Private ReadOnly mChart As C1Chart
+
+        Friend Sub New(ByVal chart As C1Chart)
+            mChart = chart
+        End Sub
 
         Public ReadOnly Property Count As Integer
             Get
@@ -306,17 +377,19 @@ Namespace Global.C1.Win.C1Chart
         End Property
 
         Public Function AddNewSeries() As ChartDataSeries
-            Dim s As New ChartDataSeries
+            Dim s As New ChartDataSeries(mChart)
             mList.Add(s)
             Return s
         End Function
 
         Public Sub RemoveAt(ByVal index As Integer)
             mList.RemoveAt(index)
+            mChart.Invalidate()
         End Sub
 
         Public Sub RemoveAll()
             mList.Clear()
+            mChart.Invalidate()
         End Sub
 
         Public Function GetEnumerator() As IEnumerator(Of ChartDataSeries) Implements IEnumerable(Of ChartDataSeries).GetEnumerator
@@ -330,6 +403,7 @@ Namespace Global.C1.Win.C1Chart
 
     Public Class ChartDataSeries
         Friend Points As PointF() = {}
+        Friend ReadOnly Chart As C1Chart
         Public ReadOnly Property PointData As ChartDataArray
         Public ReadOnly Property X As ChartDataArray
         Public ReadOnly Property Y As ChartDataArray
@@ -338,7 +412,8 @@ Namespace Global.C1.Win.C1Chart
         Public Property Label As String = ""
         Public Property LegendEntry As Boolean = True
 
-        Friend Sub New()
+        Friend Sub New(ByVal chart As C1Chart)
+            Me.Chart = chart
             PointData = New ChartDataArray(Me, 0)
             X = New ChartDataArray(Me, 1)
             Y = New ChartDataArray(Me, 2)
@@ -379,6 +454,7 @@ Namespace Global.C1.Win.C1Chart
 
         Public Sub CopyDataIn(ByVal data As Object)
             mSeries.Points = DirectCast(DirectCast(data, PointF()).Clone(), PointF())
+            mSeries.Chart.Invalidate()
         End Sub
 
         Public Function CopyDataOut() As Object
@@ -424,7 +500,22 @@ Namespace Global.C1.Win.C1Chart
     End Class
 
     Public Class Title
-        Public Property Text As String = ""
+        Private ReadOnly mChart As C1Chart
+        Private mText As String = ""
+
+        Friend Sub New(ByVal chart As C1Chart)
+            mChart = chart
+        End Sub
+
+        Public Property Text As String
+            Get
+                Return mText
+            End Get
+            Set(ByVal value As String)
+                mText = value
+                If mChart IsNot Nothing Then mChart.Invalidate()
+            End Set
+        End Property
         Public Property Visible As Boolean = True
         Public Property Compass As CompassEnum
         Public Property Size As Size

@@ -157,7 +157,7 @@ Public Class RainflowTests
         Return String.Join(" ", Enumerable.Range(0, s.Length).Select(Function(i) s.X(i) & ":" & s.Y(i)))
     End Function
 
-    ''' <summary>R7: scrolling, a new bin size, the load history and the 3-D range/mean chart.</summary>
+    ''' <summary>R7: scrolling, a new bin size, the load history (its own points only) and the 3-D range/mean chart.</summary>
     <Fact>
     Public Sub ChartKindsBinsScrollAnd3D()
         CountNew(History())
@@ -173,7 +173,7 @@ Public Class RainflowTests
                    m.cmdRainRefresh.PerformClick()
                    Assert.StartsWith("800:0 1600:0 2400:2 3200:0 4000:2", Bars(m))
                    m.cboRainChart.SelectedIndex = 3
-                   Assert.StartsWith("40179:1000 40179.13:4000 40179.25:2000 40179.38:5000", Bars(m))
+                   Assert.Equal("40179:1000 40179.13:4000 40179.25:2000 40179.38:5000 40179.5:1000 40179.63:3500 40179.75:1500 40180:4500", Bars(m))
                    m.cboRainChart.SelectedIndex = 4
                    Assert.False(m.chrtRainTab.Visible)
                    Assert.Equal("1", m.txtRainYAxis.Text)
