@@ -123,7 +123,7 @@ Public Class frmStressesFrac
 		cmdCSLocalStress.Enabled = False
 		chkIncludeSS.Enabled = False
 		chkCSIntPLoad.Enabled = True
-		chkCSIntPLoad.Checked = True
+		chkCSIntPLoad.CheckState = CheckState.Checked
 		IsEnabledPressureChks(True)
 		optMaxPipeIntP.Checked = True
 		txtMaxLoad.Enabled = True
@@ -390,11 +390,11 @@ Public Class frmStressesFrac
 		IsEnabledProofLd(False)
 		IsEnabledSStresses(False)
 		txtProofLoad.Text = 0
-		chkProofLd.Checked = False
+		chkProofLd.CheckState = CheckState.Unchecked
 		optProofLdAFTER.Checked = False
 		optProofLdPRIOR.Checked = False
-		chkPostWeldHeat.Checked = False
-        chkIncludeSS.Checked = False
+		chkPostWeldHeat.CheckState = CheckState.Unchecked
+        chkIncludeSS.CheckState = CheckState.Unchecked
 		txtQm.Text = 0
 		txtQb.Text = 0
 		mbSStressChk = False
@@ -404,19 +404,19 @@ Public Class frmStressesFrac
 		' miPreviousOpt codes: 0 or 1 is pressure, 2 is curved-shell local stress, 3 is applied
 		' loads, 4 is flat-plate or combined local stress.
 		If miPreviousOpt = 1 Or miPreviousOpt = 0 Then
-			chkCSIntPLoad.Checked = True
+			chkCSIntPLoad.CheckState = CheckState.Checked
 			optMaxPipeIntP.Checked = True
         ElseIf miPreviousOpt = 2 Then
-            chkCSIntPLoad.Checked = True
+            chkCSIntPLoad.CheckState = CheckState.Checked
             optLocalStress_1.Checked = True
             cmdCSLocalStress.Enabled = True
         ElseIf miPreviousOpt = 3 Then
-            chkFPorCSMech.Checked = True
+            chkFPorCSMech.CheckState = CheckState.Checked
             optAppliedLoad.Checked = True
             cmdFPLocalStress.Enabled = False
             cmdFPAppliedStress.Enabled = True
         Else
-            chkFPorCSMech.Checked = True
+            chkFPorCSMech.CheckState = CheckState.Checked
             optLocalStress_0.Checked = True
             cmdFPLocalStress.Enabled = True
             cmdFPLocalStress.Enabled = True
@@ -431,7 +431,7 @@ Public Class frmStressesFrac
         ' is switched off.
         If gclsFracTab.iSectionType = 1 And gclsFracTab.iFlawType = 2 Then
             chkCSIntPLoad.Enabled = False
-            chkFPorCSMech.Checked = True
+            chkFPorCSMech.CheckState = CheckState.Checked
         End If
     End Sub
 	
@@ -583,7 +583,7 @@ Public Class frmStressesFrac
 		chkProofLd.Enabled = True
 		optProofLdAFTER.Enabled = True
 		optProofLdPRIOR.Enabled = True
-		chkProofLd.Checked = True
+		chkProofLd.CheckState = CheckState.Checked
 		txtProofLoad.Text = CStr(gclsFracTab.fProofLoad)
 	End Sub
 	
@@ -945,7 +945,7 @@ Public Class frmStressesFrac
         If mbSStressChk = True Then Exit Sub
 		If Not mbFrmLoad Then 'setting
 			mbSStressChk = True
-			chkPostWeldHeat.Checked = False 'if change this also change proofldafter
+			chkPostWeldHeat.CheckState = CheckState.Unchecked 'if change this also change proofldafter
 		End If
 		If Not mbFrmLoad Then 'recalculating
             If (chkProofLd.Checked And optProofLdPRIOR.Checked) Then
@@ -967,7 +967,7 @@ Public Class frmStressesFrac
 		If mbSStressChk = True Then Exit Sub
 		If Not mbFrmLoad Then
 			mbSStressChk = True 'This gets reset when sub is complete
-			chkProofLd.Checked = False
+			chkProofLd.CheckState = CheckState.Unchecked
 			With gclsFracTab
 				' Primary stresses are reset to their stored originals before the secondary values
 				' are recalculated.

@@ -36,9 +36,12 @@ Public Class FractureTests
         Ui.Run(Sub() Ui.Main.cmdFracGeo.PerformClick(), answers.ToArray())
     End Sub
 
-    ''' <summary>The first material of the list (X52).</summary>
-    Friend Shared Sub Material()
-        Ui.Run(Sub() Ui.Main.cmdFracMtl.PerformClick(), OnForm(Of frmMaterialsFrac)(Sub(f) f.cmdOK.PerformClick()))
+    ''' <summary>The material of that row of the list (the dialog opens on the last one chosen), X52 by default.</summary>
+    Friend Shared Sub Material(Optional ByVal row As Integer = 1)
+        Ui.Run(Sub() Ui.Main.cmdFracMtl.PerformClick(), OnForm(Of frmMaterialsFrac)(Sub(f)
+                                                                                      f.grdMtls.Row = row
+                                                                                      f.cmdOK.PerformClick()
+                                                                                  End Sub))
     End Sub
 
     ''' <summary>Local stresses of a plate: membrane pm, no bending.</summary>
@@ -73,6 +76,42 @@ Public Class FractureTests
 
     Friend Shared Sub Run(ByVal ParamArray answers As Ui.Answer())
         Ui.Run(Sub() Ui.Main.cmdFracRun.PerformClick(), answers)
+    End Sub
+
+    ''' <summary>
+    ''' C7: after a plate case, an NG18 pipe case opens the stress dialog with pressure loading only
+    ''' (its tick of the pressure box clears the mechanical box), so t/ri = 0.033 is no formulation
+    ''' limit and the run shows the failure pressure.
+    ''' </summary>
+    <Fact>
+    Public Sub NG18PipeCaseAfterAPlateCaseTakesPressureOnly()
+        ChooseCase(0, 1, -1, 1, 0, -1, 1)
+        Geometry("", Sub(f)
+                         f.txtaDepth.Text = "4.5"
+                         f.txtcLength.Text = "40"
+                         f.txtWallThick.Text = "20"
+                         f.txtWidth.Text = "300"
+                         f.cmdOK.PerformClick()
+                     End Sub)
+        Material()
+        PlateStress("200")
+        Run()
+        ChooseCase(2, 0, 0, 0, 0, -1, -1)
+        Geometry("508", Sub(f)
+                            f.txtaDepth.Text = "4"
+                            f.txtcLength.Text = "60"
+                            f.txtWallThick.Text = "8"
+                            f.cmdOK.PerformClick()
+                        End Sub)
+        Material(2)
+        PipePressure("7000")
+        Assert.Empty(Ui.Messages)
+        Run()
+        Assert.Empty(Ui.Messages)
+        Ui.Run(Sub()
+                   Assert.Equal("Failure Pressure", Ui.Main.lblFracLen.Text)
+                   Assert.Equal("13323.4", Ui.Main.lblFracLenRes.Text)
+               End Sub)
     End Sub
 
     ''' <summary>C1: each method of the combo is the one the code runs; imperial units label inches on both tabs.</summary>
