@@ -2345,7 +2345,7 @@ Public Class clsTabFtg
         ' A section change resets orientation and flaw type. The flaw type list is rebuilt because
         ' Edge Flaw is offered only for flat plate.
         iFlawOrientation = 0
-        form.cboFtgOrient.Text = "Flaw Orientation"
+        FtgCboAddOrientTypes()
         iFlawType = 0
         form.cboFtgFlawType.Items.Clear()
         FtgCboAddFlawTypes()

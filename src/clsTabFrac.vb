@@ -1368,7 +1368,9 @@ Public Class clsTabFrac
     Private Sub IsEnabledBendRest(ByVal bEnable As Boolean)
         frmMain.cboFracBendRest.Enabled = bEnable
         If Not bEnable Then
+            frmMain.cboFracBendRest.Items.Clear()
             frmMain.cboFracBendRest.Text = "Bending Restraint"
+            frmMain.cboFracBendRest.Items.AddRange(New Object() {"Normal", "None (pin joint)"})
         End If
     End Sub
     Private Sub IsEnabledOrient(ByVal bEnable As Boolean)
@@ -1378,7 +1380,9 @@ Public Class clsTabFrac
         'Enables/disables the Orientation combobox
         frmMain.cboFracOpt1.Enabled = bEnable 'Change by Form Type
         If Not bEnable And Not giFracForm = 5 Then
+            frmMain.cboFracOpt1.Items.Clear()
             frmMain.cboFracOpt1.Text = "Flaw-Weld Orientation"
+            frmMain.cboFracOpt1.Items.AddRange(New Object() {"Parallel", "Perpendicular"})
         End If
     End Sub
     Public Sub IsEnabledFracResCmds(ByVal bEnabled As Boolean)
@@ -1697,7 +1701,8 @@ Public Class clsTabFrac
                     gclsFtgTab.IsEnabledFtgCbos(True)
                     IsEnabledFracCbos(True)
                     iFlawOrientation = 0  'all the combos need to be set back to minimum values
-                    .cboFracOrient.Text = "Flaw Orientation"
+                    .cboFracOrient.Items.Clear()
+                    FracCboAddFlawOrient()
                     iFlawType = 0
                     .cboFracFlawType.Items.Clear()
                     gclsFtgTab.FtgCboAddFlawTypes()
@@ -1730,7 +1735,8 @@ Public Class clsTabFrac
             End If
             ' Location is always cleared at the end, even when the buttons above were enabled.
             iFlawLocation = 0 'we've changed Orientation or Orientation/type so can't have locations
-            .cboFracLocation.Text = "Flaw Location"
+            .cboFracLocation.Items.Clear()
+            FracCboAddFlawLoc()
         End With
     End Sub  ' End Set Fracture Section Type
     Public Sub CheckProps(ByVal bFtg As Boolean)

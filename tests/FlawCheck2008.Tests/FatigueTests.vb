@@ -101,6 +101,20 @@ Public Class FatigueTests
                End Sub)
     End Sub
 
+    ''' <summary>Axial picked again after the section changed gives the flaw its orientation.</summary>
+    <Fact>
+    Public Sub OrientationPickedAgainAfterASectionChange()
+        ChooseCase(0, 0, 0, 0)
+        Ui.Run(Sub()
+                   Dim m = Ui.Main
+                   m.cboFtgSection.SelectedIndex = 1
+                   m.cboFtgSection.SelectedIndex = 0
+                   m.cboFtgOrient.SelectedIndex = 0
+                   m.cboFtgFlawType.SelectedIndex = 0
+                   Assert.Equal(1, modGlobalVars.gclsFtgTab.iFlawOrientation)
+               End Sub)
+    End Sub
+
     ''' <summary>F2: an embedded flaw starts at half its width, with teff = 2 (a + p).</summary>
     <Fact>
     Public Sub GeometryOfAnEmbeddedFlaw()

@@ -114,6 +114,35 @@ Public Class FractureTests
                End Sub)
     End Sub
 
+    ''' <summary>A case picked again after its section or flaw type changed opens the geometry.</summary>
+    <Fact>
+    Public Sub CasePickedAgainOpensTheGeometry()
+        Ui.Run(Sub()
+                   Dim m = Ui.Main
+                   m.tabFlawCheck.SelectedIndex = 2
+                   m.cmdFracReset.PerformClick()
+                   m.cboFracForm.SelectedIndex = 0
+                   m.cboFracSection.SelectedIndex = 1
+                   m.cboFracFlawType.SelectedIndex = 1
+                   m.cboFracLocation.SelectedIndex = 0
+                   Assert.True(m.cmdFracGeo.Enabled)
+                   m.cboFracSection.SelectedIndex = 0
+                   m.cboFracSection.SelectedIndex = 1
+                   m.cboFracFlawType.SelectedIndex = 1
+                   m.cboFracLocation.SelectedIndex = 0
+                   Assert.True(m.cmdFracGeo.Enabled)
+                   m.cboFracFlawType.SelectedIndex = 0
+                   m.cboFracLocation.SelectedIndex = 0
+                   m.cboFracBendRest.SelectedIndex = 0
+                   Assert.True(m.cmdFracGeo.Enabled)
+                   m.cboFracFlawType.SelectedIndex = 1
+                   m.cboFracFlawType.SelectedIndex = 0
+                   m.cboFracLocation.SelectedIndex = 0
+                   m.cboFracBendRest.SelectedIndex = 0
+                   Assert.True(m.cmdFracGeo.Enabled)
+               End Sub)
+    End Sub
+
     ''' <summary>C1: each method of the combo is the one the code runs; imperial units label inches on both tabs.</summary>
     <Fact>
     Public Sub MethodsUnitsAndCaseCombos()
