@@ -117,14 +117,9 @@ Public Class FractureTests
     ''' <summary>A case picked again after its section or flaw type changed opens the geometry.</summary>
     <Fact>
     Public Sub CasePickedAgainOpensTheGeometry()
+        ChooseCase(0, 1, -1, 1, 0, -1, -1)
         Ui.Run(Sub()
                    Dim m = Ui.Main
-                   m.tabFlawCheck.SelectedIndex = 2
-                   m.cmdFracReset.PerformClick()
-                   m.cboFracForm.SelectedIndex = 0
-                   m.cboFracSection.SelectedIndex = 1
-                   m.cboFracFlawType.SelectedIndex = 1
-                   m.cboFracLocation.SelectedIndex = 0
                    Assert.True(m.cmdFracGeo.Enabled)
                    m.cboFracSection.SelectedIndex = 0
                    m.cboFracSection.SelectedIndex = 1
