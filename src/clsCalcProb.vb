@@ -946,9 +946,10 @@ Public Class clsCalcProb
         dFtgBinSize = mfMaxLifeOrig / mlFTGBinDiv
         dCOVBinSize = mfMaxLifeOrig / miFTGCOVBinDiv
 
-        ' For a 5000-result block, 4999 / 25 = 199.96 converts to 200, so rows 0 to 24 get 200
-        ' results each. The last increment points at row 25, which is allocated but not read.
-        iNumSimsInCOVBin = UBound(garrdProbResults, 2) / 25
+        ' The results per row are n / 25 rounded up, so a block of any size, a stopped one too,
+        ' fills no row past 24: 5000 results give 200 a row. The last increment may point at
+        ' row 25, which is allocated but not read.
+        iNumSimsInCOVBin = (UBound(garrdProbResults, 2) + 25) \ 25
 
         iCOVRowBin = 0
         iColBin = 0

@@ -50,13 +50,13 @@ Public Class ProbTests
         f.cmdSpmBrowse.PerformClick()
     End Sub
 
-    ''' <summary>Runs the problem and stops it after 40 simulations of the first block of 5000.</summary>
-    Private Shared Function RunAndStop() As Ui.Answer()
+    ''' <summary>Runs the problem and stops it after atSims simulations of the first block of 5000.</summary>
+    Private Shared Function RunAndStop(Optional ByVal atSims As Integer = 40) As Ui.Answer()
         Return {OnForm(Of frmProbabilistic)(Sub(f)
                                                 f.tabProbability.SelectedIndex = 5
                                                 f.cmdRunProgress.PerformClick()
                                             End Sub),
-                New Ui.Answer With {.Match = Function(x) TypeOf x Is frmProbabilistic AndAlso Val(Mid(DirectCast(x, frmProbabilistic).lblFileXofY.Text, 20)) >= 40,
+                New Ui.Answer With {.Match = Function(x) TypeOf x Is frmProbabilistic AndAlso Val(Mid(DirectCast(x, frmProbabilistic).lblFileXofY.Text, 20)) >= atSims,
                                     .Act = Sub(x) DirectCast(x, frmProbabilistic).cmdStop.PerformClick()}}
     End Function
 
@@ -118,6 +118,17 @@ Public Class ProbTests
         Assert.InRange(c.Average(), 5.1E-13, 5.32E-13)
         Assert.True(CInt(sims) >= 40 And CInt(sims) < 5000, sims)
         Assert.StartsWith("COV achieved: ,", File.ReadAllLines(Path.Combine(dir, "run1.pfr"))(0))
+    End Sub
+
+    ''' <summary>Q4: a run stopped after about 28 simulations, with fewer results than 25 a row, ends with its results.</summary>
+    <Fact>
+    Public Sub RunStoppedEarlyEndsWithItsResults()
+        Dim dir = RainflowTests.Folder("probearly")
+        Dim spm = FatigueTests.StressSpectrum(dir)
+        Dim sims As String = Nothing
+        Prob(Sub(f) Define(f, dir), {OnFileDialog(spm)}.Concat(RunAndStop(28)).Concat({OnForm(Of frmProbabilistic)(Sub(f) sims = f.txtNumSimsRun.Text)}).ToArray())
+        Assert.InRange(CInt(sims), 28, 36)
+        Assert.True(File.Exists(Path.Combine(dir, "run1.pfr")))
     End Sub
 
     ''' <summary>Q2 and Q4: a through flaw's random length, Normal(20, 3), is the length each draw uses.</summary>
