@@ -24,8 +24,7 @@ Public Class clsRndNumGen
         Dim nRand As New RNGCryptoServiceProvider()
         nRand.GetBytes(bytes)
         val = Convert.ToInt32(bytes(0))
-        val = nRand.GetHashCode
-        val = bytes(0) + nRand.GetHashCode
+        val = CInt(bytes(0)) + (CInt(bytes(1)) << 8) + (CInt(bytes(2)) << 16)
         ' A NumSides of zero throws DivideByZeroException.
         Return CInt(val Mod NumSides + 1)
     End Function
@@ -44,12 +43,14 @@ Public Class clsRndNumGen
     Private Function nLessThan1(Optional ByRef numsides As Integer = 1000) As Double
         Dim rndnum1 As New RNGCryptoServiceProvider
         Dim sngRndNum As Double
-        ' Because numsides is ByRef, the caller's variable receives this hash; OutNums writes it
+        Dim rndBytes(3) As Byte
+        rndnum1.GetBytes(rndBytes)
+        ' Because numsides is ByRef, the caller's variable receives this value; OutNums writes it
         ' as each row's second column.
-        numsides = rndnum1.GetHashCode
+        numsides = BitConverter.ToInt32(rndBytes, 0) And Int32.MaxValue
         sngRndNum = numsides / Int32.MaxValue
         ' The low 26 bits lie in 0..67108863, so dividing by 67108863 lets both 0 and 1 occur:
-        ' 67108863 gives 1.0. Masking keeps a negative hash (Mono gives them) inside that range.
+        ' 67108863 gives 1.0.
         sngRndNum = (numsides And 67108863) / 67108863
         Return sngRndNum 'OK output between 0 adn 1 & can be 1 or 0 as well as a full floating pt number
     End Function
