@@ -934,8 +934,8 @@ Public Class clsBatch
 
     ''' <summary>
     ''' Returns True for the older reader. Files without "flaw" in the first field, and headers
-    ''' whose major part is at most 3 and minor part at most 14, use it. The parts are compared
-    ''' separately, so 2.19 returns False. An error also returns False, which makes the caller use
+    ''' at version 3.14 or below, use it. The major part is compared first, so 2.19 returns True.
+    ''' An error also returns False, which makes the caller use
     ''' ReadSpmv314.
     ''' </summary>
     Public Function SelectSpmRoutine(ByVal sSpmFile As String) As Boolean
@@ -958,7 +958,7 @@ Public Class clsBatch
                 GetVersion(dMaj, dMin, dRev, sLine)
                 miMajor = CInt(dMaj)
                 miMinor = CInt(dMin)
-                If dMaj <= 3 And dMin <= 14 Then
+                If dMaj < 3 Or (dMaj = 3 And dMin <= 14) Then
                     SelectSpmRoutine = True
                 Else
                     SelectSpmRoutine = False
@@ -1009,7 +1009,6 @@ Public Class clsBatch
             SetBatchSCF(fLine)
         End If
 
-        bVarsCopy = True
     End Sub
 
     ''' <summary>
@@ -1133,7 +1132,7 @@ Public Class clsBatch
 
                 ' Only kPa and psi spectra can give a pressure here. Any other unit leaves no
                 ' stress and clears bVarsCopy.
-                If gclsFtgTab.fSpmFileMaxP <> 0 And (LCase(.sUnits) = "kpa" Or LCase(.sUnits) = "psi") Then
+                If gclsFtgTab.fSpmFileMaxP <> 0 And (LCase(gclsFtgTab.sSpmFileUnits) = "kpa" Or LCase(gclsFtgTab.sSpmFileUnits) = "psi") Then
                     .fMaxPressureForm = CType(gclsFtgTab.fSpmFileMaxP * gfSIPressToDisp, Single)
                     mbBchSpmFVals = True
                 Else
@@ -2205,7 +2204,7 @@ Public Class clsBatch
             oClsFileIOWriteBatch.SaveBatchSummary(iFNum, 4, fLine) 'defines d/t a/c output in the file
         ElseIf giFracForm = 5 Then 'PVRC Method
             If bContinue Then
-                ' AppK exceptions are ignored here, and the summary line is still written.
+                ' If AppK throws, only the line name and the error are written to the summary.
                 Try
                     Dim AppK As clsCalcAppK
                     Dim ex As Exception
@@ -2225,9 +2224,10 @@ Public Class clsBatch
                     AppK.GetAppKReults()
                     AppK.Dispose()
                     AppK = Nothing
-                Catch ex As Exception
-                Finally
                     oClsFileIOWriteBatch.SaveBatchSummary(iFNum, 7, fLine) 'defines d/t a/c output in the file
+                Catch ex As Exception
+                    msBatchQA = "AppK Error - " + ex.Message
+                    WriteLine(iFNum, gutBatch(CInt(fLine)).sAnalysisName, msBatchQA)
                 End Try
             End If
         Else
@@ -2439,9 +2439,8 @@ Public Class clsBatch
 
     ''' <summary>
     ''' lFinalPt is the last fatigue node. A trailing node with zero length is dropped from all four
-    ''' arrays. The fracture table then refers to the same arrays as the fatigue table, because
-    ''' array assignment shares the reference rather than copying, so an element change through one
-    ''' table shows in the other.
+    ''' arrays. The fracture table then gets its own copies of the depth and length arrays, and
+    ''' shares the life and cycle arrays with the fatigue table.
     ''' </summary>
     Private Sub ResetForFracPROB(ByRef lFinalPt As Integer, ByRef bContinue As Boolean, ByVal fCalcCnt As Single)
         lFinalPt = CType(gclsFtgTab.mfCnt, Integer)
@@ -2465,8 +2464,8 @@ Public Class clsBatch
             ReDim Preserve gclsFtgTab.mfCycles(lFinalPt)
         End If
 
-        gclsFracTab.md_aDepth = gclsFtgTab.md_aDepth
-        gclsFracTab.md_cLength = gclsFtgTab.md_cLength
+        gclsFracTab.md_aDepth = CType(gclsFtgTab.md_aDepth.Clone, Double())
+        gclsFracTab.md_cLength = CType(gclsFtgTab.md_cLength.Clone, Double())
         gclsFracTab.mfLife = gclsFtgTab.mfLife
         gclsFracTab.mfCycles = gclsFtgTab.mfCycles
 
@@ -2510,13 +2509,13 @@ Public Class clsBatch
                 AppK.GetAppKReults()
                 AppK.Dispose()
                 AppK = Nothing
+                mclsWriteFile.SaveBatchSummary(iFNum, 14, fLine) 'defines d/t a/c output in the file
 
             Catch ex As Exception
-
-            Finally
-                ' The summary is written in Finally, so a simulation still gets a line when the
-                ' AppK calculation throws.
-                mclsWriteFile.SaveBatchSummary(iFNum, 14, fLine) 'defines d/t a/c output in the file
+                ' A simulation still gets a line when the AppK calculation throws, with the
+                ' line name and the error in place of the results.
+                msBatchQA = "AppK Error - " + ex.Message
+                WriteLine(iFNum, gutBatch(CInt(fLine)).sAnalysisName, msBatchQA)
             End Try
         Else
 
@@ -2625,7 +2624,7 @@ Public Class clsBatch
             .miNode = 1
             mclsCalcBS7910.msFracStatus = "ACCEPTABLE"
             'Reinitialize array
-            gclsFtgTab.mfSIFArr = New Single(UBound(.md_aDepth), 2) {}
+            gclsFtgTab.mfSIFArr = New Single(2, UBound(.md_aDepth)) {}
 
         End With
 
@@ -2797,7 +2796,7 @@ Public Class clsBatch
                     mclsRead.Dispose()
                 End If
 
-                If Not (mclsCalcFtg Is Nothing) Then
+                If Not (mclsWriteFile Is Nothing) Then
                     mclsWriteFile.Dispose()
 
                 End If
