@@ -31,6 +31,7 @@ Public Class clsBatchRainflow
             Call clsCalcRain.SetCalcVars()
             Dim bCalcWorked As Boolean
             bCalcWorked = clsCalcRain.RainflowNew(True)
+            bContinue = bCalcWorked
             If bCalcWorked Then
                 Call clsCalcRain.GetCalcVars()
             End If
