@@ -803,8 +803,8 @@ Public Class clsCalcAppK
                     If mdYtemp < daD And mdYdouble < mdarrK4_Abar_d(iCurIndex) Then
                         iLowIndex = iCurIndex
                         ' Setting the counter to miMaxInd makes Next step past it and end the
-                        ' loop, so later curves keep their old values and only entries 0 to
-                        ' iLowIndex come from this call.
+                        ' loop, so later curves keep their old values; entry 1 is also filled
+                        ' below when the match is at curve 0.
                         iCurIndex = miMaxInd
                     End If
                 Else
@@ -815,6 +815,10 @@ Public Class clsCalcAppK
             Next
             ' With no match the counter ends at miMaxInd + 1, so the last curve is used.
             If iLowIndex < 0 Then iLowIndex = iCurIndex - 1
+            If iLowIndex = 0 Then
+                mdYvalue = CalcYValue(iUpIndex, 1, mdYdouble)
+                If mdYvalue > 0 Then mdarrk4_d(1) = mdYvalue * dPipeWall_t Else mdarrk4_d(1) = -1
+            End If
 
             mdL1_d = L1MaxInterpolation(iLowIndex, mdYvalue, mdarrk4_d, daD)
             ' Brittle fracture fails only for a positive limit that is no longer than the flaw
@@ -998,9 +1002,8 @@ Public Class clsCalcAppK
         iFirstIndex = 0
 
         iLowIndex = -1
-        ' Only geometry option 0 sets this ratio. In the other options it keeps its default of 0,
-        ' so the curves are evaluated at x = 0.
-        If miFracGeoOpts = 0 Then mdYdouble = mdAbar / (2 * mf_Geo_L_p_Form * gfDispToSILinear + daD)
+        ' The ratio is set for every geometry option from Abar and the flaw depth.
+        mdYdouble = mdAbar / (2 * mf_Geo_L_p_Form * gfDispToSILinear + daD)
         ' 0.88 is the top of the embedded-flaw Abar range; at or above it the limit is the full
         ' circumference.
         If mdYdouble < 0.88 Then
@@ -1021,6 +1024,10 @@ Public Class clsCalcAppK
             Next
             ' Without a match the counter ends at miMaxInd + 1, so the last curve is used.
             If iLowIndex < 0 Then iLowIndex = i - 1
+            If iLowIndex = 0 Then
+                mdYvalue = CalcYValue(iFirstIndex, 1, mdYdouble)
+                If mdYvalue > 0 And mdYvalue <= 0.71 Then mdarrk5_d(1) = mdYvalue * mf_teff Else mdarrk5_d(1) = -1
+            End If
             mdL1_d = L1MaxInterpolation(iLowIndex, mdYvalue, mdarrk5_d, daD)
             If mdL1_d <= dcL And mdL1_d > 0 Then
                 iMetPassStatus = False
@@ -1087,8 +1094,8 @@ Public Class clsCalcAppK
             Getd2cFinal(idaDx, dTo_d, dBetta, dCosTerm, dSinTerm, dCalcRatio, dCurDiff, dDiffLimit, i2cCnt, d2cLimit, bDone)
         Loop Until bDone = True
 
-        ' Plastic collapse passes when the limit length is at least md2cUser, which is twice the
-        ' first user half-length in every geometry option.
+        ' Plastic collapse passes when the limit length is at least md2cUser, which is the
+        ' length of the flaw being evaluated.
         If idaDx < md2cUser Then
             Calc_L2Max = False
         Else
@@ -1275,7 +1282,7 @@ Public Class clsCalcAppK
         i = 1
         iLow = 1
 
-        ReDim arrLimits(iGeoLimitInd, 4)
+        ReDim arrLimits(Math.Max(iGeoLimitInd, 1), 4)
 
         ' Initial Fatigue Calculations. 
         If miFlawType = 1 Then
@@ -1303,6 +1310,7 @@ Public Class clsCalcAppK
         If mdBritFracPass = True And mdPlastCollapsePass = True Then
 
             'Check Geometry #2 = Life = INUMP for Failure
+            md2cUser = 2 * md_cLength(iGeoLimitInd)
             If miFlawType = 1 Then
                 mdBritFracPass = CalcSurfL1Max(md_aDepth(iGeoLimitInd), _
                                                2 * md_cLength(iGeoLimitInd))
@@ -1336,6 +1344,7 @@ Public Class clsCalcAppK
                     iMid = CInt(((iHigh - iLow) / 2) + iLow)
 
                     'Check Geometry #2 = Life = INUMP for Failure
+                    md2cUser = 2 * md_cLength(iMid)
                     If miFlawType = 1 Then
                         mdBritFracPass = CalcSurfL1Max(md_aDepth(iMid), 2 * md_cLength(iMid))
                         mdPlastCollapsePass = Calc_L2Max(md_aDepth(iMid))
@@ -1366,8 +1375,18 @@ Public Class clsCalcAppK
                     End If
 
                 Loop Until iDiff < 2
-                ' miFailInd is the last index tested, which may be on either side of the boundary.
-                miFailInd = iMid
+                ' miFailInd is the first failing index; its results are restored if the last test passed.
+                miFailInd = iHigh
+                If iMid <> iHigh Then
+                    md2cUser = 2 * md_cLength(iHigh)
+                    If miFlawType = 1 Then
+                        mdBritFracPass = CalcSurfL1Max(md_aDepth(iHigh), 2 * md_cLength(iHigh))
+                        mdPlastCollapsePass = Calc_L2Max(md_aDepth(iHigh))
+                    Else
+                        mdBritFracPass = CalcEmbL1Max(2 * md_aDepth(iHigh), 2 * md_cLength(iHigh))
+                        mdPlastCollapsePass = Calc_L2Max(2 * md_aDepth(iHigh))
+                    End If
+                End If
             Else
                 ' The flaw still passes at the 10 % circumference limit, so that limit index is
                 ' reported.
@@ -1435,10 +1454,12 @@ Public Class clsCalcAppK
                 ' Trial surface flaws are given a length of twice the depth, and embedded ones a
                 ' length equal to their height.
                 md_cTemp = 2 * md_aTemp
+                md2cUser = md_cTemp
                 mdBritFracPass = CalcSurfL1Max(md_aTemp, md_cTemp)
                 mdPlastCollapsePass = Calc_L2Max(md_aTemp)
             Else
                 md_cTemp = md_aTemp
+                md2cUser = md_cTemp
                 mdBritFracPass = CalcEmbL1Max(md_aTemp, md_cTemp)
                 mdPlastCollapsePass = Calc_L2Max(md_aTemp)
             End If
