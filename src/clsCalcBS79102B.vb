@@ -76,6 +76,7 @@ Public Class clsCalcBS79102B
                 fTStrain = mfTStrain
             End If
         Catch excep As Exception
+            bError = False
             MessageBox.Show("Error Number " & Err.Number & " " & Err.Description & ControlChars.CrLf & "Please check your stress-strain file.", "File Read Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
 
@@ -90,6 +91,7 @@ Public Class clsCalcBS79102B
 
         Try
 
+            Erase mfStrainStressData
             iFileNum = FreeFile()
             FileOpen(iFileNum, sFName, OpenMode.Input)
 
