@@ -1003,8 +1003,8 @@ Public Class clsCalcFtg
             bFtgContinue = Check_a2c(fDummy)
             If Not bFtgContinue Then PreFtgChksAndSets = False
         End If
-        ' This result replaces any earlier bFtgContinue value from this routine.
-        bFtgContinue = FtgLmtChk(fCWRatio)
+        ' The limit check runs only when the earlier checks in this routine passed.
+        bFtgContinue = bFtgContinue AndAlso FtgLmtChk(fCWRatio)
         If miFlawType = 4 And Not bFtgContinue Then
             PreFtgChksAndSets = False 'Don't continue if edge flaw has length a greater than the limit.
         End If
@@ -1930,7 +1930,7 @@ Public Class clsCalcFtg
             End If
             ' Growth is retarded only while the tip still lies inside the largest zone reached
             ' so far (fMaxRtd).
-            If dKrtd(i) < fMaxRtd Or FlawDepth <= fMaxRtd Then
+            If dKrtd(i) < fMaxRtd And FlawDepth < fMaxRtd Then
                 ' Example: zone 0.1, distance to fMaxRtd 0.4, mfRtdParam 2 gives c =
                 ' (0.1/0.4)^2 = 0.0625. An unretarded increment of 0.1 gives c1 = (0.1/0.3)^2
                 ' = 0.111, so Cp = (0.0625 + 0.111)/2 = 0.087.
@@ -2427,7 +2427,7 @@ Public Class clsCalcFtg
 
             If r < 0 Then
                 mfDKThreshold = 170
-            ElseIf r >= 0 Or r < 0.5 Then
+            ElseIf r >= 0 And r < 0.5 Then
                 mfDKThreshold = 170 - (214 * r)
             Else
                 mfDKThreshold = 63
