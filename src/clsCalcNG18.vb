@@ -867,9 +867,11 @@ Public Class clsCalcNG18
                 'finding radial measurements for the slope at depth until UofP = 0
                 fa2(0) = 0.1
                 .f_atRatio = 0.1
+                mf_atRatio = .f_atRatio
                 .mfNG18FailP(0) = GetFailurePressure(True)
                 fa2(1) = 0.2
                 .f_atRatio = 0.2
+                mf_atRatio = .f_atRatio
                 .mfNG18FailP(1) = GetFailurePressure(True)
                 'Finding radial measurements
                 fDeltaUofPa(0) = Math.Abs(.mfNG18FailP(0) - fPmax)
@@ -894,6 +896,7 @@ Public Class clsCalcNG18
                     fDeltaUofPa_of_r(0) = fDeltaUofPa_of_r(1)
                     fa2(1) = fa2(1) + dx
                     .f_atRatio = fa2(1)
+                    mf_atRatio = .f_atRatio
 
                     .mfNG18FailP(1) = GetFailurePressure(True)
                     fDeltaUofPa(1) = Math.Abs(.mfNG18FailP(1) - fPmax)
