@@ -121,11 +121,13 @@ Public Class clsCalcSN
         fSigmaN = GetSigmaNought()
         If fSigmaN <> 0 Then
           fMinersSum = GetMinersSum(fSigmaN)
+        Else
+          bContinue = False
         End If
 
         ' Extreme load is applied only outside the equivalent spectrum run. Otherwise the whole of
         ' mfTotaltime is the spectrum time.
-        If (mbExtremeLd = True And mbRunFtgSpmEq = False) Then
+        If (bContinue = True And mbExtremeLd = True And mbRunFtgSpmEq = False) Then
           ' Check for extreme load
           ExtremeLoad(bContinue, fMinersSum, fSNSpecTime, fSigmaN)
         Else
@@ -251,6 +253,7 @@ Public Class clsCalcSN
 
       ' Adjust the yield strength if required
       fYSmod = mfYs
+      If (miUnits = 1) Then fYSmod = fYSmod / 1000.0#
       ' Method 0 checks against 60% of yield.
       If miSNMtlMethod = 0 Then
         fYSmod = 0.6 * fYSmod
@@ -479,7 +482,7 @@ Public Class clsCalcSN
 
     ' Adjust the yield strength if required
     If (miSNMtlMethod = 0) Then
-      fYSmod = 0.6 * fYSmod
+      fYSmod = 0.8 * fYSmod
     End If
     bMsgLoop = True
 
@@ -561,6 +564,7 @@ Public Class clsCalcSN
     Dim fQysNMinerSum As Single
     Dim fSNStressRangeSave() As Single
     Dim fFreqSave() As Single
+    Dim fMinersCalcSave(,) As Single
 
     ' Calculate S-N result for QY fraction
     fQysNStress = mfYs * mfQYFrac
@@ -569,6 +573,7 @@ Public Class clsCalcSN
     ' Confusion hear to enter the loop
     fSNStressRangeSave = mfSNStressRng
     fFreqSave = mfFreq
+    fMinersCalcSave = mfMinersCalc
     ReDim mfSNStressRng(1)
     ReDim mfFreq(1)
 
@@ -581,6 +586,7 @@ Public Class clsCalcSN
     ' Reset for the ResultsGridDisp routine
     mfSNStressRng = fSNStressRangeSave
     mfFreq = fFreqSave
+    mfMinersCalc = fMinersCalcSave
     ' This is the spectrum damage divided by the damage of one QY cycle, so it is the number of QY
     ' cycles that do equal damage.
     mfQYSNResult = fMinersSum / fQysNMinerSum
