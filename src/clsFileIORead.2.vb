@@ -547,6 +547,10 @@ Partial Public Class clsFileIORead : Implements IDisposable
                 aTemp(i) = CDate(sD & "/" & sM & "/" & sDtTemp(2))
 
             Next i
+        Else
+            For i = 1 To lNTimeSteps
+                aTemp(i) = CDate(gclsRainTab.sTimeStep(i))
+            Next i
         End If
         ' The base date only ever moves earlier, never later.
         dtBase = CDate(gclsRainTab.sHistBaseDt)
