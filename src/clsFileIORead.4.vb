@@ -55,6 +55,7 @@ Partial Public Class clsFileIORead
 
                 'Get spectrum description info
                 gclsFtgTab.sSpmFileDesc = m_frRead.ReadLine()
+                sReadData = m_frRead.ReadLine()
                 ' Lines are gathered into the description until one whose text, after its first
                 ' character, starts with "chart" or "unit"; that first character is ignored as
                 ' with the header.
