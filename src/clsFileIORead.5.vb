@@ -70,7 +70,7 @@ Partial Public Class clsFileIORead
                         sKey = sKey.Replace(CChar(""""), CChar(" "))
                         sKey = sKey.Trim
                         sInStr = sKey
-                        sKey = sKey.Substring(0, 5)
+                        sKey = Microsoft.VisualBasic.Left(sKey, 5)
                     End If
 
                     ' The UNITS line ends the loop and is not added to the description.
@@ -390,7 +390,7 @@ Partial Public Class clsFileIORead
             ElseIf BinNum = upperBin Then
                 ' One trailing character is stripped from the last cell. If it is still not
                 ' numeric, the bin becomes 0.
-                If Not IsNumeric(sSpmMB(BinNum)) Then
+                If Not IsNumeric(sSpmMB(BinNum)) AndAlso sSpmMB(BinNum).Length > 0 Then
                     sSpmMB(BinNum) = sSpmMB(BinNum).Substring(0, sSpmMB(BinNum).Length - 1)
                 End If
                 If Not IsNumeric(sSpmMB(BinNum)) Then
