@@ -137,7 +137,7 @@ Partial Public Class clsFileIORead
             bOldFileType = True
         End If
 
-        Do While Not EOF(iFNum)
+        Do While bFRead AndAlso Not EOF(iFNum)
 
             intCount = intCount + 1
             Input(iFNum, vTempName)
