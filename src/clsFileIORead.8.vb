@@ -549,6 +549,7 @@ Partial Public Class clsFileIORead
                     Dim iLine As Integer = 0
                 End If
             End While
+            Return iFlag = 0
         Catch ex As Exception
             MsgBox(ex.Message)
         Finally
