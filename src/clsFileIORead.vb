@@ -355,9 +355,9 @@ Partial Public Class clsFileIORead
                 sNewModDate2 = sSplitArr(1)
                 sSecondDate = sNewModDate2 & "/" & sNewModDate1 & "/" & sSplitArr(2)
 
-                ' When more than two rows were already held, the start moves to the first row this
+                ' When two or more rows were already held, the start moves to the first row this
                 ' call appended, so earlier rows keep the order they already have.
-                If iElementStop > 1 Then iElementStop += 1
+                If mf_alPressure.Count > 1 Then iElementStop += 1
                 For i = iElementStop To iTotCount
                     sRead = CStr(ms_alTimeArr(i))
 
@@ -423,9 +423,9 @@ Partial Public Class clsFileIORead
                 Exit Sub
             End Try
             ' This is the elapsed days between the header dates; for example, 1 Jan 00:00 to 2 Jan
-            ' 12:00 gives 1.5. Each OADate is rounded to Single first, so for OADate values from
-            ' 32768 to 65535 the result moves in steps of about 0.004 day.
-            fTimeArg = CSng(dtEnd.ToOADate) - CSng(dtStart.ToOADate)
+            ' 12:00 gives 1.5. The difference is taken in Double and only then rounded to
+            ' Single.
+            fTimeArg = CSng(dtEnd.ToOADate - dtStart.ToOADate)
             ' The value accumulates, so appending several files sums their spans.
             gclsRainTab.fNewTime = gclsRainTab.fNewTime + fTimeArg
 
