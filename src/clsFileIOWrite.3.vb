@@ -324,54 +324,45 @@ Partial Public Class clsFileIOWrite
             lengthDigSig = 3
         End If
 
-        Dim sigDigLife As Integer
-        ' Lives under 365 days get 3 decimal places and longer ones 1, so a short life does not
-        ' round to 0.0 years; for example 200 days is written as 0.548 and 4000 days as 11.0.
-        If gclsFtgTabL.mf_LifeRes(i) / 365 < 1 Then
-            sigDigLife = 3
-        Else
-            sigDigLife = 1
-        End If
-
         'A. add multiple. results
         If gclsFtgTabL.iStressDefn = 1 Then  'multiple stress defn.
             If gclsFtgTabL.iFlawType = 1 Then 'part circumferential
                 For i = 1 To Cnt
                     ' Each row must follow the column order of the labels in WriteLblsFtg.
-                    WriteLine(iFNum, gclsFtgTabL.msCaseName(i), System.Math.Round(gclsFtgTabL.mf_aDepthRes(i), lengthDigSig).ToString, System.Math.Round(gclsFtgTabL.mf_cLenRes(i), lengthDigSig).ToString, System.Math.Round(gclsFtgTabL.mf_LifeRes(i) / 365, sigDigLife).ToString, gclsFtgTabL.mf_CycleRes(i).ToString)
+                    WriteLine(iFNum, gclsFtgTabL.msCaseName(i), System.Math.Round(gclsFtgTabL.mf_aDepthRes(i), lengthDigSig).ToString, System.Math.Round(gclsFtgTabL.mf_cLenRes(i), lengthDigSig).ToString, System.Math.Round(gclsFtgTabL.mf_LifeRes(i) / 365, LifeSigDig(gclsFtgTabL.mf_LifeRes(i))).ToString, gclsFtgTabL.mf_CycleRes(i).ToString)
                 Next i
             ElseIf gclsFtgTabL.iFlawType = 2 Then  'full circumferential
                 For i = 1 To Cnt
-                    WriteLine(iFNum, gclsFtgTabL.msCaseName(i), gclsFtgTabL.fWallThickForm.ToString, System.Math.Round(gclsFtgTabL.mf_cLenRes(i), lengthDigSig).ToString, System.Math.Round(gclsFtgTabL.mf_LifeRes(i) / 365, sigDigLife).ToString, gclsFtgTabL.mf_CycleRes(i).ToString)
+                    WriteLine(iFNum, gclsFtgTabL.msCaseName(i), gclsFtgTabL.fWallThickForm.ToString, System.Math.Round(gclsFtgTabL.mf_cLenRes(i), lengthDigSig).ToString, System.Math.Round(gclsFtgTabL.mf_LifeRes(i) / 365, LifeSigDig(gclsFtgTabL.mf_LifeRes(i))).ToString, gclsFtgTabL.mf_CycleRes(i).ToString)
                 Next i
             ElseIf gclsFtgTabL.iFlawType = 3 Then  'full axial
                 For i = 1 To Cnt
                     ' Only the depth is doubled here, giving 2af. The length result is written as
                     ' stored.
-                    WriteLine(iFNum, gclsFtgTabL.msCaseName(i), System.Math.Round(2 * gclsFtgTabL.mf_aDepthRes(i), lengthDigSig).ToString, System.Math.Round(gclsFtgTabL.mf_cLenRes(i), lengthDigSig).ToString, System.Math.Round(gclsFtgTabL.mf_LifeRes(i) / 365, sigDigLife).ToString, gclsFtgTabL.mf_CycleRes(i).ToString)
+                    WriteLine(iFNum, gclsFtgTabL.msCaseName(i), System.Math.Round(2 * gclsFtgTabL.mf_aDepthRes(i), lengthDigSig).ToString, System.Math.Round(gclsFtgTabL.mf_cLenRes(i), lengthDigSig).ToString, System.Math.Round(gclsFtgTabL.mf_LifeRes(i) / 365, LifeSigDig(gclsFtgTabL.mf_LifeRes(i))).ToString, gclsFtgTabL.mf_CycleRes(i).ToString)
                 Next i
             ElseIf gclsFtgTabL.iFlawType = 4 Then  'part axial
                 For i = 1 To Cnt
-                    WriteLine(iFNum, gclsFtgTabL.msCaseName(i), gclsFtgTabL.fWallThickForm.ToString, System.Math.Round(gclsFtgTabL.mf_cLenRes(i), lengthDigSig).ToString, System.Math.Round(gclsFtgTabL.mf_LifeRes(i) / 365, sigDigLife).ToString, gclsFtgTabL.mf_CycleRes(i).ToString)
+                    WriteLine(iFNum, gclsFtgTabL.msCaseName(i), gclsFtgTabL.fWallThickForm.ToString, System.Math.Round(gclsFtgTabL.mf_cLenRes(i), lengthDigSig).ToString, System.Math.Round(gclsFtgTabL.mf_LifeRes(i) / 365, LifeSigDig(gclsFtgTabL.mf_LifeRes(i))).ToString, gclsFtgTabL.mf_CycleRes(i).ToString)
                 Next i
             End If
         Else  '1 stress defn
             If gclsFtgTabL.iFlawType = 1 Then 'part circumferential
                 For i = 1 To Cnt
-                    ' This length is always rounded to 3 places, whatever the unit system.
-                    WriteLine(iFNum, System.Math.Round(gclsFtgTabL.mf_aDepthRes(i), lengthDigSig).ToString, System.Math.Round(gclsFtgTabL.mf_cLenRes(i), 3).ToString, System.Math.Round(gclsFtgTabL.mf_LifeRes(i) / 365, sigDigLife).ToString, gclsFtgTabL.mf_CycleRes(i).ToString)
+                    ' This length is rounded to the precision of the unit system.
+                    WriteLine(iFNum, System.Math.Round(gclsFtgTabL.mf_aDepthRes(i), lengthDigSig).ToString, System.Math.Round(gclsFtgTabL.mf_cLenRes(i), lengthDigSig).ToString, System.Math.Round(gclsFtgTabL.mf_LifeRes(i) / 365, LifeSigDig(gclsFtgTabL.mf_LifeRes(i))).ToString, gclsFtgTabL.mf_CycleRes(i).ToString)
                 Next i
             ElseIf gclsFtgTabL.iFlawType = 2 Then 'full circumferential
                 For i = 1 To Cnt
-                    WriteLine(iFNum, gclsFtgTabL.fWallThickForm.ToString, System.Math.Round(gclsFtgTabL.mf_cLenRes(i), lengthDigSig).ToString, System.Math.Round(gclsFtgTabL.mf_LifeRes(i) / 365, sigDigLife).ToString, gclsFtgTabL.mf_CycleRes(i).ToString)
+                    WriteLine(iFNum, gclsFtgTabL.fWallThickForm.ToString, System.Math.Round(gclsFtgTabL.mf_cLenRes(i), lengthDigSig).ToString, System.Math.Round(gclsFtgTabL.mf_LifeRes(i) / 365, LifeSigDig(gclsFtgTabL.mf_LifeRes(i))).ToString, gclsFtgTabL.mf_CycleRes(i).ToString)
                 Next i
             ElseIf gclsFtgTabL.iFlawType = 3 Then 'full axial
                 For i = 1 To Cnt
-                    WriteLine(iFNum, System.Math.Round(2 * gclsFtgTabL.mf_aDepthRes(i), lengthDigSig).ToString, System.Math.Round(gclsFtgTabL.mf_cLenRes(i), lengthDigSig).ToString, System.Math.Round(gclsFtgTabL.mf_LifeRes(i) / 365, sigDigLife).ToString, gclsFtgTabL.mf_CycleRes(i).ToString)
+                    WriteLine(iFNum, System.Math.Round(2 * gclsFtgTabL.mf_aDepthRes(i), lengthDigSig).ToString, System.Math.Round(gclsFtgTabL.mf_cLenRes(i), lengthDigSig).ToString, System.Math.Round(gclsFtgTabL.mf_LifeRes(i) / 365, LifeSigDig(gclsFtgTabL.mf_LifeRes(i))).ToString, gclsFtgTabL.mf_CycleRes(i).ToString)
                 Next i
             ElseIf gclsFtgTabL.iFlawType = 4 Then 'part axial
                 For i = 1 To Cnt
-                    WriteLine(iFNum, gclsFtgTabL.fWallThickForm.ToString, System.Math.Round(gclsFtgTabL.mf_cLenRes(i), lengthDigSig).ToString, System.Math.Round(gclsFtgTabL.mf_LifeRes(i) / 365, sigDigLife).ToString, gclsFtgTabL.mf_CycleRes(i).ToString)
+                    WriteLine(iFNum, gclsFtgTabL.fWallThickForm.ToString, System.Math.Round(gclsFtgTabL.mf_cLenRes(i), lengthDigSig).ToString, System.Math.Round(gclsFtgTabL.mf_LifeRes(i) / 365, LifeSigDig(gclsFtgTabL.mf_LifeRes(i))).ToString, gclsFtgTabL.mf_CycleRes(i).ToString)
                 Next i
             End If
         End If
@@ -379,6 +370,15 @@ Partial Public Class clsFileIOWrite
         'dispose objects
         gclsFtgTabL = Nothing
     End Sub
+
+    Private Function LifeSigDig(ByVal fLifeDays As Double) As Integer
+        ' Lives under 365 days get 3 decimal places and longer ones 1, so a short life does not
+        ' round to 0.0 years; for example 200 days is written as 0.548 and 4000 days as 11.0.
+        If fLifeDays / 365 < 1 Then
+            Return 3
+        End If
+        Return 1
+    End Function
 
     Public Sub SaveSN(ByVal sFName As String)
         Dim iFNum As Short
