@@ -533,14 +533,17 @@ Partial Public Class clsFileIOWrite
 
             iFNum = FreeFile()
             FileOpen(iFNum, sBinFName, OpenMode.Binary)
-            iEndLoop = UBound(.mfPlotLr)
-            ' The upper bound goes first so a reader can size its arrays before reading. The Lr
-            ' points and then the Delr points follow, and a reader must use the same order and
-            ' types.
-            FilePut(iFNum, iEndLoop)
-            FilePut(iFNum, .mfPlotLr)
-            FilePut(iFNum, .mfPlotDelr)
-            FileClose(iFNum)
+            Try
+                iEndLoop = UBound(.mfPlotLr)
+                ' The upper bound goes first so a reader can size its arrays before reading. The Lr
+                ' points and then the Delr points follow, and a reader must use the same order and
+                ' types.
+                FilePut(iFNum, iEndLoop)
+                FilePut(iFNum, .mfPlotLr)
+                FilePut(iFNum, .mfPlotDelr)
+            Finally
+                FileClose(iFNum)
+            End Try
 
         End With
 
