@@ -125,9 +125,9 @@ Partial Public Class clsFileIOWrite
         With clsFracData
 
             If .iFRACUnits = 0 Then
-                sRound = "(kPa)"
+                sRound = "kPa"
             Else
-                sRound = "(psi)"
+                sRound = "psi"
             End If
 
             'Write the problem stuff.
@@ -220,6 +220,8 @@ Partial Public Class clsFileIOWrite
             WriteProbMtlInputs(iFBResult, clsData)
 
             WriteProbTolInputs(iFBResult, clsData)
+
+            SaveProbInputs = True
 
         Catch ex As Exception
             MessageBox.Show("There was an error saving the Probabilistic Input File.", "File Save Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -356,7 +358,7 @@ Partial Public Class clsFileIOWrite
                 sFlawLoc = "Weld Toe/HAZ"
             Else
                 sFlawLoc = "No Flaw Location selected"
-                .iFlawOrientation = -1
+                .iFlawLocation = -1
             End If
 
             WriteLine(iFNum, sSectionType, sFlawOrientation, sFlawType, sFlawLoc)
