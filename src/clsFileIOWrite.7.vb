@@ -70,9 +70,9 @@ Partial Public Class clsFileIOWrite
                     WriteLine(iFNum, "Weibull")
                     ' The spectrum always gets the Weibull captions, whatever iTypeSpmFile holds.
                     Call GetLblText(enStochasticType.iWEIBULL, strLbl1, strLbl2)
-                    strText = strLbl1 & .fSpmScale.ToString
+                    strText = strLbl1 & .fSpmShape.ToString
                     WriteLine(iFNum, strText)
-                    strText = strLbl2 & .fSpmShape.ToString
+                    strText = strLbl2 & .fSpmScale.ToString
                     WriteLine(iFNum, strText)
                     strText = "# of Bins: " & .iNumBins.ToString
                     WriteLine(iFNum, strText)
