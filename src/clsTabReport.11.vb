@@ -171,13 +171,14 @@ Partial Public Class clsTabReport
         ' Flaw types 1 and 3 give 5 groups of 9 rows, and each group opens with a label line. A
         ' "pressure =" label sets iOptStressFrac to 1, and any other label sets it to 2.
         If gclsFracTab.iFlawType = 1 Or gclsFracTab.iFlawType = 3 Then
+            Dim bCaseStart As Boolean = (LCase(mvParseDummy1) = "case name =")
             For iCase = 1 To 5
                 ' Sets the spacing before the third group: 2 blank lines, or 7 when the block
                 ' began with a case name.
-                If iCase = 3 And LCase(mvParseDummy1) <> "case name =" Then
+                If iCase = 3 And Not bCaseStart Then
                     mvDummy = vbLf & vbLf
                     frmMain.rtfSumReport.AppendText(mvDummy)
-                ElseIf iCase = 3 And LCase(mvParseDummy1) = "case name =" Then
+                ElseIf iCase = 3 And bCaseStart Then
                     mvDummy = vbLf & vbLf & vbLf & vbLf & vbLf & vbLf & vbLf
                     frmMain.rtfSumReport.AppendText(mvDummy)
                 End If
