@@ -265,8 +265,7 @@ Partial Public Class clsTabReport
             pos = .rtfSumReport.Find(mvString2, mlStart, mlEnding, RichTextBoxFinds.WholeWord Or RichTextBoxFinds.MatchCase)
             If pos <> -1 Then
                 .rtfSumReport.Select()
-                .rtfSumReport.SelectionFont = New System.Drawing.Font("Arial", 10.0F, FontStyle.Bold)
-                .rtfSumReport.SelectionFont = New System.Drawing.Font("Arial", 10.0F, FontStyle.Underline)
+                .rtfSumReport.SelectionFont = New System.Drawing.Font("Arial", 10.0F, FontStyle.Bold Or FontStyle.Underline)
             End If
 
             pos = .rtfSumReport.Find("Material Information", mlStart, mlEnding, RichTextBoxFinds.WholeWord Or RichTextBoxFinds.MatchCase)
