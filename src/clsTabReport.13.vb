@@ -535,6 +535,7 @@ Partial Public Class clsTabReport
 			LockWindowUpdate(0)
 			
 		Catch ex As Exception
+			LockWindowUpdate(0)
 			
 			' Any exception lands here, whether it comes from the open, a read or the formatting.
 			' The message shown depends only on mbFracCgdRead.
