@@ -139,9 +139,9 @@ Partial Public Class clsTabReport
             k = gclsFtgTab.mfMeanBins.GetUpperBound(0)
 
             For i = 1 To k
-                ' A block starts at i = 1 and at every multiple of 4. Each block prints at most
-                ' three mean bins, i to i + 2.
-                If i = 1 Or i Mod 4 = 0 Then
+                ' A block starts at i = 1 and every third bin after it (1, 4, 7, ...). Each block
+                ' prints at most three mean bins, i to i + 2.
+                If (i - 1) Mod 3 = 0 Then
                     If i = 1 Then
                         mvDummy = vbLf & "Load Range" & vbTab & vbTab & "Mean Freq." & vbTab & vbTab & "Mean Freq." & vbTab & vbTab & "Mean Freq." & vbLf
                         modUtils.WriteToClipboard(mvDummy)
