@@ -267,9 +267,9 @@ Partial Public Class clsTabReport
         'Else = Finite Fatigue Life Cycles = 125536 Cycles
 
         sResult = mvDummy
-        ' The line must not be empty, or Substring throws. Lines starting with "F" store the value
-        ' as fSNTime; all others store it as fSNMS.
-        If sResult.ToUpper().Substring(0, 1) = "F" Then
+        ' Lines starting with "FA" (failure time) store the value as fSNTime; all others store
+        ' it as fSNMS.
+        If sResult.ToUpper().StartsWith("FA") Then
             'fatigue result= 0.543
             sFullString = Trim(sFullString)
             LsPos = InStr(1, sFullString, " ", CompareMethod.Text)
