@@ -150,9 +150,9 @@ Partial Public Class clsTabReport
             Input(iFileNum, sLine)
             If LCase(Left(sLine, 4)) = "flaw" Then
                 GetVersion(sRevMajor, sRevMinor, sRevPoint, sLine)
-                ' Returns True only when both the major part is at most 3 and the minor part is at
-                ' most 14, each checked on its own. For example, 2.15 returns False.
-                If sRevMajor <= 3 And sRevMinor <= 14 Then
+                ' Returns True when the version is at most 3.14, comparing the major part first and
+                ' the minor part only when the major part is 3. For example, 2.15 returns True.
+                If sRevMajor < 3 Or (sRevMajor = 3 And sRevMinor <= 14) Then
                     'if the file is fr1
                     bOK = True
                 Else
