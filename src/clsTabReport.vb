@@ -244,6 +244,7 @@ Partial Public Class clsTabReport
             ' mlEnding is read again once writing is done, and the caret is restored to it after
             ' formatting.
             .rtfSumReport.SelectionStart = 0
+            mlStart = 0
             LockWindowUpdate(.rtfSumReport.Handle.ToInt32)
             .rtfSumReport.SelectionAlignment = HorizontalAlignment.Center
             mvParseDummy1 = sAnalysisTitle
@@ -474,8 +475,6 @@ Partial Public Class clsTabReport
                     If sLast3 = "fr1" Then miFrFile = 1
                     If sLast3 = "fr2" Then miFrFile = 2
                     If sLast3 = "fr3" Then miFrFile = 3
-                    frmMain.cmdSumFrac.Enabled = True
-                    frmMain.cmdSumFracChrt.Enabled = True
 
 
                 ElseIf iModule = 5 Then
@@ -506,8 +505,8 @@ Partial Public Class clsTabReport
             FormatSpectrumFile()
 
         ElseIf iModule = 2 Then
-            ' Matches SNA anywhere in the path, in any case, not only in the extension.
-            If msRptFtgFile.ToUpper.Contains("SNA") Then
+            ' Matches the .sna extension, in any case.
+            If IO.Path.GetExtension(msRptFtgFile).ToUpper = ".SNA" Then
                 FormatSNAFile()
             Else
                 FormatFTGFile()
@@ -528,6 +527,10 @@ Partial Public Class clsTabReport
                 If mbFRead Then
                     FormatFractureFile314()
                 End If
+            End If
+            If mbFRead Then
+                frmMain.cmdSumFrac.Enabled = True
+                frmMain.cmdSumFracChrt.Enabled = True
             End If
 
         ElseIf iModule = 5 Then
@@ -595,7 +598,7 @@ Partial Public Class clsTabReport
 
                 WriteSpmPRange()
 
-                If mfVersion >= 4.2 Then
+                If mfVersion >= 4.2F Then
                     WriteRain3DMatrix()
                 End If
 

@@ -76,7 +76,8 @@ Public Class ReportTests
     ''' <summary>P3: the crack growth results of a .ftg and the damage of a .sna.</summary>
     <Fact>
     Public Sub FatigueResultsGoIntoTheReport()
-        Dim dir = RainflowTests.Folder("rptftg")
+        ' A folder name holding "sna" does not make the .ftg an S-N file.
+        Dim dir = RainflowTests.Folder("snapftg")
         FatigueTests.PlateCase(dir)
         FatigueTests.Run(Path.Combine(dir, "plate.ftg"))
         Report(Function(m) m.cmdSumClear)
