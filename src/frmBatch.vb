@@ -2,6 +2,7 @@ Public Class frmBatch
 	
     Dim mbRunBatch As Boolean
     Dim msBatchFName As String
+    Dim msSNFName As String
     Dim msBatchPath As String
     Dim miListIndex As Short
     Dim msBatchSpmFile As String
@@ -219,8 +220,9 @@ Public Class frmBatch
         Else
             OpenBatchSummaryFile(iFNum)
         End If
+        Try
         'Disable buttons to prevent re-click
-        FrmEnable(True, True)
+        FrmEnable(False, True)
 
         'Initialise the loop control variable
         fLine = 0
@@ -283,10 +285,12 @@ Public Class frmBatch
             Loop
         End If
 
+        Finally
         FileClose(iFNum)
         ' The frame is re-enabled, but Run is re-enabled only when the last row ended with
         ' bContinue True.
         FrmEnable(True, bContinue)
+        End Try
 
         ' Disposes the fatigue calculator that BatchBS7910Frac creates for each row.
         If Not gclsBatch.mclsCalcFtg Is Nothing Then
@@ -340,9 +344,9 @@ Public Class frmBatch
 
 			gclsFtgTab.iFtgForm = 2
 
-			' The row's .sna file is named from sAnalysisName. After the loop, msBatchFName holds
-			' the last row's name, not the CSV name.
-			msBatchFName = gutSNBatch(CInt(fLine)).sAnalysisName
+			' The row's .sna file is named from sAnalysisName, kept apart from the CSV name in
+			' msBatchFName.
+			msSNFName = gutSNBatch(CInt(fLine)).sAnalysisName
 
             ' iUnits 1 selects module units 0 (kPa, MPa, N) and any other value selects units 1
             ' (psi, lbf). This must come before SetBatchLoadType, which reads iFTGUnits.
@@ -410,6 +414,10 @@ Public Class frmBatch
                 End If
                 clsFileIOReadObj.Dispose()
                 clsFileIOReadObj = Nothing
+                If Not mbFRead Then
+                    bContinue = False
+                    Exit Function
+                End If
                 gclsFtgTab.mfPrange = gclsFtgTab.mfSpmFilePRange
                 gclsFtgTab.mfFreq = gclsFtgTab.mfSpmFileFreq
                 gclsFtgTab.fTotaltime = gclsFtgTab.fSpmFileTime
@@ -588,7 +596,7 @@ Public Class frmBatch
 		Call clsSNCalc.GetSNCalcVars()
 
         Dim clsFileIOWriteBatchObj As New clsFileIOWriteBatch
-        clsFileIOWriteBatchObj.SaveBatchSN(msBatchPath & msBatchFName & ".sna", fLine)
+        clsFileIOWriteBatchObj.SaveBatchSN(msBatchPath & msSNFName & ".sna", fLine)
         clsFileIOWriteBatchObj = Nothing
     End Sub
 	''' <summary>
@@ -767,11 +775,12 @@ Public Class frmBatch
                     ClsCalcAPPKObj = Nothing
 
                 Catch ex As Exception
-
+                    bContinue = False
+                    gclsFracTab.msBatchQA = Trim(gclsFracTab.msBatchQA & " Appendix K calculation error: " & ex.Message)
                 Finally
-                    ' This runs in Finally, so the Appendix K file and summary line are written
-                    ' even when the calculation throws; the exception is discarded.
-                    clsFileIOWriteBatchObj.SaveBatchAppK(fLine, msBatchPath)
+                    ' This runs in Finally, so the summary line is written even when the
+                    ' calculation throws; the Appendix K file is written only for a completed row.
+                    If bContinue Then clsFileIOWriteBatchObj.SaveBatchAppK(fLine, msBatchPath)
                     clsFileIOWriteBatchObj.SaveBatchSummary(iFNum, 7, fLine)
                     cmdCancel.Text = "Exit"
                 End Try
@@ -1045,8 +1054,8 @@ Public Class frmBatch
 
 		End If
 
-		gclsFracTab.md_aDepth = gclsFtgTab.md_aDepth
-		gclsFracTab.md_cLength = gclsFtgTab.md_cLength
+		gclsFracTab.md_aDepth = CType(gclsFtgTab.md_aDepth.Clone, Double())
+		gclsFracTab.md_cLength = CType(gclsFtgTab.md_cLength.Clone, Double())
 		gclsFracTab.mfLife = gclsFtgTab.mfLife
 		gclsFracTab.mfCycles = gclsFtgTab.mfCycles
 
@@ -1112,11 +1121,12 @@ Public Class frmBatch
                 ClsCalcAPPKObj = Nothing
 
             Catch ex As Exception
-
+                bContinue = False
+                gclsFracTab.msBatchQA = Trim(gclsFracTab.msBatchQA & " Appendix K calculation error: " & ex.Message)
             Finally
-                ' This runs in Finally, so a row whose Appendix K calculation throws is still
-                ' written with whatever gclsFracTab holds, and the exception is discarded.
-                Call clsFileIOWriteBatchObj.SaveBatchAppK(fLine, msBatchPath)
+                ' This runs in Finally, so the summary line is written even when the
+                ' calculation throws; the Appendix K file is written only for a completed row.
+                If bContinue Then Call clsFileIOWriteBatchObj.SaveBatchAppK(fLine, msBatchPath)
                 clsFileIOWriteBatchObj.SaveBatchSummary(iFNum, 14, fLine)
                 cmdCancel.Text = "Exit"
             End Try
@@ -1283,6 +1293,7 @@ Public Class frmBatch
                 mCalcBS7910.mfCnt = mCalcBS7910.mfCnt + 1
 
             Loop
+            If mCalcBS7910.mfCnt > mlFinalPt + 1 Then mCalcBS7910.mfCnt = mlFinalPt + 1
         End If
 
         mbContinue = gclsBatch.mbContinue
