@@ -692,14 +692,15 @@ Public Class frmMaterial_SN
         Dim iFile As Short, iNDims As Short, iCount As Short, sFileName As String
         'Make sure if number thickness effect limit is what is displayed
         Try
-            If cboMethod.SelectedIndex = 4 Then
+            If cboMethod.SelectedIndex = 4 And mbFormLoad = False Then
                 gclsFtgTab.fSNEffLmt = CSng(txtEffLmt.Text)
-            Else : gclsFtgTab.fSNEffLmt = mfEffLmt
+            ElseIf mbFormLoad = False Then
+                gclsFtgTab.fSNEffLmt = mfEffLmt
             End If
 
             ' The global limit is kept in millimetres. Imperial input is scaled by IN_MM here, and
             ' SetYS_EffLmt scales it back with MM_IN for display.
-            If gclsFtgTab.iFTGUnits = 1 Then
+            If gclsFtgTab.iFTGUnits = 1 And mbFormLoad = False Then
                 gclsFtgTab.fSNEffLmt = gclsFtgTab.fSNEffLmt * IN_MM
             End If
 
@@ -726,8 +727,8 @@ Public Class frmMaterial_SN
 
 
             ' The file holds metric intercepts, but while the form is open they are imperial. They
-            ' are converted back before writing, except while the form is still loading.
-            If gclsFtgTab.iFTGUnits = 1 And Not mbFormLoad = True Then 'Metric
+            ' are converted back before writing.
+            If gclsFtgTab.iFTGUnits = 1 Then 'Metric
                 For iCount = 0 To iNDims
                     mvUserLinear(INTERCEPT, iCount) = GetConvertIntercept(mvUserLinear(SLOPE, iCount), mvUserLinear(INTERCEPT, iCount), True)
                 Next
@@ -743,7 +744,7 @@ Public Class frmMaterial_SN
 
             If iNDims = 0 AndAlso (mvUserBiLinear(1, 0) = Nothing) Then iNDims = -1
 
-            If gclsFtgTab.iFTGUnits = 1 And Not mbFormLoad = True Then 'Metric
+            If gclsFtgTab.iFTGUnits = 1 Then 'Metric
                 For iCount = 0 To iNDims
                     mvUserBiLinear(INTERCEPT, iCount) = GetConvertIntercept(mvUserBiLinear(SLOPE, iCount), mvUserBiLinear(INTERCEPT, iCount), True)
                 Next
@@ -753,7 +754,7 @@ Public Class frmMaterial_SN
                 ' Intercept 2 is not kept for user curves. The 11 only fills its column, and
                 ' ReadSNUser discards it on reading.
                 WriteLine(iFile, mvUserBiLinear(DETAIL, iCount), CSng(mvUserBiLinear(SLOPE, iCount)), CSng(mvUserBiLinear(INTERCEPT, iCount)), _
-                        CSng(mvUserBiLinear(SLOPE2, iCount)), 11, CSng(mvUserBiLinear(CYCLELMT, iCount)), CSng(mvUserBiLinear(THICKEXP2, iCount)))
+                        CSng(mvUserBiLinear(SLOPE2, iCount)), 11, CSng(mvUserBiLinear(4, iCount)), CSng(mvUserBiLinear(5, iCount)))
             Next
 
 
@@ -766,8 +767,8 @@ Public Class frmMaterial_SN
     End Sub
     ''' <summary>
     ''' Rebuilds, from the grid rows, only the user array of the curve form now shown. Grid row 0 is
-    ''' the header, so grid row i goes to column i − 1. Bilinear grid columns 4 and 5 go to CYCLELMT
-    ''' and THICKEXP2, the indices SaveUserArr writes them from.
+    ''' the header, so grid row i goes to column i − 1. Bilinear grid columns 4 and 5 go to indices
+    ''' 4 and 5, the indices SaveUserArr writes them from.
     ''' </summary>
     Private Sub GetUserArrValsFromGrid()
         Dim iRowCount As Short
@@ -776,7 +777,7 @@ Public Class frmMaterial_SN
         If mbLinear = True Then
             ReDim mvUserLinear(3, iRowCount - 1)
         Else
-            ReDim mvUserBiLinear(6, iRowCount - 1)
+            ReDim mvUserBiLinear(5, iRowCount - 1)
         End If
 
         For i As Short = 1 To iRowCount
@@ -790,8 +791,8 @@ Public Class frmMaterial_SN
                 mvUserBiLinear(SLOPE, i - 1) = grdSNMtls.Rows(i)(SLOPE)
                 mvUserBiLinear(INTERCEPT, i - 1) = grdSNMtls.Rows(i)(INTERCEPT)
                 mvUserBiLinear(SLOPE2, i - 1) = grdSNMtls.Rows(i)(SLOPE2)
-                mvUserBiLinear(CYCLELMT, i - 1) = grdSNMtls.Rows(i)(4)
-                mvUserBiLinear(THICKEXP2, i - 1) = grdSNMtls.Rows(i)(5)
+                mvUserBiLinear(4, i - 1) = grdSNMtls.Rows(i)(4)
+                mvUserBiLinear(5, i - 1) = grdSNMtls.Rows(i)(5)
             End If
         Next
     End Sub
@@ -807,6 +808,7 @@ Public Class frmMaterial_SN
         Else
             mvUserBiLinear = mvMtlDat 'Bilinear
         End If
+        Call GetUserArrValsFromGrid()
         If IsNumeric(txtEffLmt.Text) Then
             mfEffLmt = txtEffLmt.Text
         Else
@@ -826,7 +828,7 @@ Public Class frmMaterial_SN
         mvUserBiLinear(SLOPE, 0) = 3
         mvUserBiLinear(INTERCEPT, 0) = 11
         mvUserBiLinear(SLOPE2, 0) = 5
-        mvUserBiLinear(CYCLELMT, 0) = 1.0E+07
+        mvUserBiLinear(INTERCEPT2, 0) = 1.0E+07
 
         If gclsFtgTab.iFTGUnits = 1 Then
             mvUserLinear(INTERCEPT, 0) = GetConvertIntercept(mvUserLinear(SLOPE, 0), mvUserLinear(INTERCEPT, 0), False)
@@ -980,6 +982,7 @@ Public Class frmMaterial_SN
             txtEffLmt.Enabled = False
         ElseIf cboMethod.SelectedIndex = 3 Then
             miMethod = 3
+            mlChosenMtl = mlMtlDNV203
             If mbLinear = True Then
                 Call UpdateGridVals(mvDNV203Linear, 4, 15, False)
             Else
@@ -997,14 +1000,14 @@ Public Class frmMaterial_SN
             If mbLinear = True Then
                 iNMtls = mvUserLinear.GetUpperBound(1) + 1
                 Call UpdateGridVals(mvUserLinear, 4, iNMtls, True)
-                If mlMtlUser > mvUserLinear.GetUpperBound(1) Then
-                    mlMtlUser = mvUserLinear.GetUpperBound(1)
+                If mlMtlUser > mvUserLinear.GetUpperBound(1) + 1 Then
+                    mlMtlUser = mvUserLinear.GetUpperBound(1) + 1
                 End If
             Else
                 iNMtls = mvUserBiLinear.GetUpperBound(1) + 1
                 Call UpdateGridVals(mvUserBiLinear, 6, iNMtls, True)
-                If mlMtlUser > mvUserBiLinear.GetUpperBound(1) Then
-                    mlMtlUser = mvUserBiLinear.GetUpperBound(1)
+                If mlMtlUser > mvUserBiLinear.GetUpperBound(1) + 1 Then
+                    mlMtlUser = mvUserBiLinear.GetUpperBound(1) + 1
                 End If
             End If
             mlChosenMtl = mlMtlUser
@@ -1304,7 +1307,7 @@ Public Class frmMaterial_SN
 
     Private Sub cmdAddNew_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdAddNew.Click
         Dim iRow As Short, i As Short
-        iRow = mvMtlDat.GetUpperBound(1)
+        iRow = mvMtlDat.GetUpperBound(1) + 1
         'Add  new material to the end of the array
         i = iRow
         If mbLinear Then
@@ -1335,7 +1338,7 @@ Public Class frmMaterial_SN
         Else
             m_dtDataTable.Rows.Add(New Object() {"New", "3", mvMtlDat(INTERCEPT, i), "3", mvMtlDat(INTERCEPT2, i), 1.0E+07, "0.25"})
         End If
-        grdSNMtls.Row = i
+        grdSNMtls.Row = i + 1
         cmdOK.Enabled = True
         If mbLinear = True Then
             mvUserLinear = mvMtlDat
