@@ -247,7 +247,7 @@ Public Class frmMaterials
                 'for linear calcs, use k trans, need to scale, on start up,
                 'need to do conversion, since mats tab has not disp data for setting
                 'numbers, as it does in mats.frm, when mats data has been entered.
-                mf_alMtl_KTrans(i) = mf_alMtl_KTrans(i) * 0.00689476 * 5.039841267341661
+                mf_alMtl_KTrans(i) = mf_alMtl_KTrans(i) / 0.00689476 / 5.039841267341661
             End If
 
             'and import into the form's arrays
@@ -768,9 +768,35 @@ Public Class frmMaterials
             mf_alMtl_UTS.RemoveAt(Row - 1)
             mf_alMtl_YS.RemoveAt(Row - 1)
 
+            'shift the 1-based file arrays so later materials keep their own data
+            ShiftMtlDown(msName, Row)
+            ShiftMtlDown(mfYSMtl, Row)
+            ShiftMtlDown(mfcMtl, Row)
+            ShiftMtlDown(mfmMtl, Row)
+            ShiftMtlDown(mfc2Mtl, Row)
+            ShiftMtlDown(mfm2Mtl, Row)
+            ShiftMtlDown(mfKTransMtl, Row)
+            ShiftMtlDown(mfUTSMtl, Row)
+            ShiftMtlDown(mfCTODMtl, Row)
+            ShiftMtlDown(mfE_YmMtl, Row)
+            ShiftMtlDown(mfPoissonMtl, Row)
+            ShiftMtlDown(mfCVNaMtl, Row)
+            ShiftMtlDown(mfCVNMtl, Row)
+            ShiftMtlDown(msStrainFile, Row)
+            ShiftMtlDown(mfCalcYS, Row)
+            ShiftMtlDown(mfCalcUTS, Row)
+            ShiftMtlDown(msStrainFUnits, Row)
+
             'decrement # of mats so if save later the loop accounts for it
             miNMtls = miNMtls - 1
         End If
+    End Sub
+
+    Private Sub ShiftMtlDown(Of T)(ByVal arr() As T, ByVal iFrom As Integer)
+        'moves entries above iFrom down by one and clears the last entry
+        If iFrom > UBound(arr) Then Exit Sub
+        Array.Copy(arr, iFrom + 1, arr, iFrom, UBound(arr) - iFrom)
+        arr(UBound(arr)) = Nothing
     End Sub
 
     Private Sub optLinear_CheckedChanged(ByVal sender As System.Object, _
@@ -990,6 +1016,9 @@ Public Class frmMaterials
             Else
                 mfTempCa = CSng(sTemp)
             End If
+        Else
+            mfTempCa = 0
+            bCOK = False
         End If
 
         If bOK = True Then
@@ -1005,7 +1034,7 @@ Public Class frmMaterials
 
         ' In bilinear mode grid columns 3, 4 and 5 are C2, m2 and delta K transition, following
         ' the column moves in optBiLinear_CheckedChanged.
-        If mbLinear = False Then
+        If mbLinear = False And bOK = True Then
             sTemp = CStr(grdMtls.Rows(r).Item(3))
             bOK = IsNumeric(sTemp)
             If bOK = True Then
@@ -1300,7 +1329,7 @@ Public Class frmMaterials
                         sTemp1 = CStr(grdMtls.Rows(i).Item(3))
                         If IsNumeric(sTemp1) Then
                             fTest = CSng(sTemp1)
-                            fTest = fTest / (0.034748481 ^ mfmMtl(i) / IN_MM)
+                            fTest = fTest / (0.034748481 ^ mfm2Mtl(i) / IN_MM)
                         Else
                             fTest = 0.0F
                         End If
