@@ -496,22 +496,24 @@ Public Class frmMaterialsFrac
 
                 End If
 
-                ms_alMtlName.Add(sStName)
-                ' Formulations 1 and 4 show the strain-derived YS and UTS in the grid; the others
-                ' show the entered ones.
-                If giFracForm = 1 Or giFracForm = 4 Then
-                    mf_alYS.Add(fCalYs)
-                    mf_alUTS.Add(fCalUTS)
-                Else
-                    mf_alYS.Add(fYS)
-                    mf_alUTS.Add(fUTS)
-                End If
+                If miNumMats > 4 Then 'custom material added by user
+                    ms_alMtlName.Add(sStName)
+                    ' Formulations 1 and 4 show the strain-derived YS and UTS in the grid; the others
+                    ' show the entered ones.
+                    If giFracForm = 1 Or giFracForm = 4 Then
+                        mf_alYS.Add(fCalYs)
+                        mf_alUTS.Add(fCalUTS)
+                    Else
+                        mf_alYS.Add(fYS)
+                        mf_alUTS.Add(fUTS)
+                    End If
 
-                mf_alCTOD.Add(fCTOD)
-                mf_alE_YM.Add(f_E_YM)
-                mf_alPoisson.Add(fv)
-                mf_alCVNa.Add(fCVNA)
-                mf_alCVN.Add(fCVNtemp)
+                    mf_alCTOD.Add(fCTOD)
+                    mf_alE_YM.Add(f_E_YM)
+                    mf_alPoisson.Add(fv)
+                    mf_alCVNa.Add(fCVNA)
+                    mf_alCVN.Add(fCVNtemp)
+                End If
 
                 'store separale items for the strain Case
                 msStrainFile(miNumMats) = sStrainFile
@@ -520,11 +522,13 @@ Public Class frmMaterialsFrac
                 ' keeps the path while the list and grid show only the file name.
                 Call ParseStrainFile(sStrainFile)
                 'Name needs to be saved to the file so he doesnt have to reselect each time he runs the program.
-                ms_alStrainFile.Add(sStrainFile)
-                ms_alStrainUnits.Add(sStrainFUnit)
+                If miNumMats > 4 Then 'custom material added by user
+                    ms_alStrainFile.Add(sStrainFile)
+                    ms_alStrainUnits.Add(sStrainFUnit)
 
-                If gclsFracTab.iFRACUnits = 1 Then 'imperial
-                    Call ConvertMtlsToIMP(CShort(miNumMats - 1))
+                    If gclsFracTab.iFRACUnits = 1 Then 'imperial
+                        Call ConvertMtlsToIMP(CShort(miNumMats - 1))
+                    End If
                 End If
                 msName(miNumMats) = sStName
                 ' This layout has no C2, m2 or K transition, so those array entries stay 0 here.
@@ -549,6 +553,7 @@ Public Class frmMaterialsFrac
             MessageBox.Show("Error in file load.", "Error in File Load", MessageBoxButtons.OK, MessageBoxIcon.Error)
 
 
+            FileClose(iFNum)
             'default to loading previouly saved file
             Call ReadDefaultVals()
 
@@ -1645,7 +1650,7 @@ Public Class frmMaterialsFrac
                 sFileName = msStrainFile(iCur) 'drop the path from the file name
                 Call ParseStrainFile(sFileName)
                 sScratch = grdMtls.Rows.Item(iCur).Item(8) 'Is the file name different?
-                If sScratch <> msStrainFile(iCur) Then
+                If sScratch <> msStrainFile(iCur) And sScratch <> sFileName Then
                     mbSaveChangedMtl = True
                 End If
                 sScratch = grdMtls.Rows.Item(iCur).Item(9) 'Is the units name different?
