@@ -287,6 +287,7 @@ Partial Public Class frmProbabilistic
         Dim sPic As String
         ' The array has eleven slots, indices 0 to 10.
         Dim sPicPaths(10) As String
+        Dim imgOld As Image = picFlaw.Image
 
         ' Pictures load from a BMPs folder beside the program. Image.FromFile throws if a file
         ' is missing, and the exception leaves this method.
@@ -349,6 +350,8 @@ Partial Public Class frmProbabilistic
                 picFlaw.Image = Nothing
             End If
         End With
+
+        If imgOld IsNot Nothing AndAlso picFlaw.Image IsNot imgOld Then imgOld.Dispose()
 
     End Sub
 
