@@ -455,7 +455,7 @@ Partial Public Class frmProbabilistic
         With mclsData
             txtSpmFile.Text = .sSpmFile
             txtSpmScale.Text = .fSpmScale.ToString
-            txtSpmShape.Text = .fSpmScale.ToString
+            txtSpmShape.Text = .fSpmShape.ToString
             txtSpmBins.Text = .iNumBins.ToString
 
             txtMembrane.Text = .fMembrane.ToString

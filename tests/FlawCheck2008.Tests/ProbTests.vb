@@ -84,6 +84,8 @@ Public Class ProbTests
         Dim prb = Path.Combine(dir, "inputs.prb")
         Prob(Sub(f) Define(f, dir), OnFileDialog(spm),
              OnForm(Of frmProbabilistic)(Sub(f)
+                                             f.txtSpmShape.Text = "2"
+                                             f.txtSpmScale.Text = "5"
                                              f.tabProbability.SelectedIndex = 0
                                              f.cmdSaveProbInputs.PerformClick()
                                          End Sub), OnFileDialog(prb))
@@ -92,10 +94,10 @@ Public Class ProbTests
         Prob(Sub(f) f.cmdReadProbInputs.PerformClick(), OnFileDialog(prb),
              OnForm(Of frmProbabilistic)(Sub(f)
                                              got.AddRange({f.txtAnalysisName.Text, f.txtFilePath.Text, CStr(f.cboSection.SelectedIndex), CStr(f.radProb_a.Checked), f.txtMean_a.Text, f.txtStdDev_a.Text,
-                                                           CStr(f.cboType_MtlC.SelectedIndex), f.txtSpmFile.Text, f.txtDesignLife.Text})
+                                                           CStr(f.cboType_MtlC.SelectedIndex), f.txtSpmFile.Text, f.txtSpmShape.Text, f.txtDesignLife.Text})
                                          End Sub))
         Assert.Empty(Ui.Messages)
-        Assert.Equal({"run", dir, "1", "True", "3", "0.3", "1", spm, "20"}, got)
+        Assert.Equal({"run", dir, "1", "True", "3", "0.3", "1", spm, "2", "20"}, got)
     End Sub
 
     ''' <summary>
