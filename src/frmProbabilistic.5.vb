@@ -532,16 +532,16 @@ Partial Public Class frmProbabilistic
             'Determine filetype (*.spmfile or comma delimmited file)
             FileOpen(iSPMFile, sSpmFile, OpenMode.Input)
             ' Input stops at the first comma or line end, so vTemp1 holds only the first field. A
-            ' first field under 4 characters makes Substring throw and lands in the Catch.
+            ' first field under 4 characters is taken as a comma-delimited file.
             Input(iSPMFile, vTemp1)
 
-            If vTemp1.Substring(0, 4).ToLower = "flaw" Then
+            If vTemp1.Length >= 4 AndAlso vTemp1.Substring(0, 4).ToLower = "flaw" Then
                 modUtils.GetVersion(f3, f4, f5, vTemp1)
                 miMajor = CInt(f3)
                 miMinor = CInt(f4)
-                ' Both parts must be within bounds. For example, 3.12 gives True, while 3.15, 4.0
-                ' and 2.20 give False, since 20 > 14.
-                If f3 <= 3 And f4 <= 14 Then
+                ' Versions up to 3.14 give True. For example, 3.12 and 2.20 give True, while 3.15
+                ' and 4.0 give False.
+                If f3 < 3 Or (f3 = 3 And f4 <= 14) Then
                     bTemp = True
                 Else
                     bTemp = False
@@ -562,9 +562,9 @@ Partial Public Class frmProbabilistic
             Return bTemp
         Catch ex As Exception
             If gclsBatch.miBatchRun = 0 Then
-                MessageBox.Show(gclsBatch.miBatchRun = 0, "Error in File Load", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                MessageBox.Show(ex.Message, "Error in File Load", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
             Else
-                gclsBatch.msBatchQA = (gclsBatch.miBatchRun = 0)
+                gclsBatch.msBatchQA = ex.Message
             End If
             ' Clearing mbFRead stops the caller from running either reader after a failed
             ' detection.
