@@ -631,6 +631,9 @@ Partial Public Class frmProbabilistic
             Else
                 'Then the analysis type is Dk - only a failure probability is produced
                 mclsData.iAnalysisType = 1
+                lblProbOfFail.Text = "Probability of Failure"
+                lbl95ConInt.Text = "Upper Bound Probability of Failure (95% of Confidence Interval)"
+                lblResCOV.Text = "COV "
                 Exit Sub    'SO STOP READING!!!!!
             End If
 
@@ -651,14 +654,10 @@ Partial Public Class frmProbabilistic
 
                 iCntLine += 1
             Loop
-            If mclsData.iAnalysisType = 1 Then
-                'Then "Dk"
-                lblProbOfFail.Text = "Probability of Failure"
-                lbl95ConInt.Text = "Upper Bound Probability of Failure (95% of Confidence Interval)"
-                lblResCOV.Text = "COV "
-            End If
         Catch ex As System.Exception
             MessageBox.Show("Error in results file read.", "Error in File Read", MessageBoxButtons.OK, MessageBoxIcon.Warning)
+            mclsData.fDesignLife = mfYearsOrig
+            Throw
         Finally
             m_frRead.Close()
             m_fsInput.Close()
