@@ -194,7 +194,10 @@ Public Class frmRainflow_Append
                     End If
                 End If
                 ansr = .ShowDialog()
-                If ansr = System.Windows.Forms.DialogResult.Cancel Then Exit Sub
+                If ansr = System.Windows.Forms.DialogResult.Cancel Then
+                    mbReadFile = False
+                    Exit Sub
+                End If
 
                 mbReadFile = True
 
@@ -231,6 +234,7 @@ Public Class frmRainflow_Append
                 'Added for reading the pre-5.0 version of FlawCheck
 
                 mbFileExists = SelectRGTRoutine(.FileName)
+                If Not gclsRainTab.bFRead Then mbReadFile = False
 
 
                 If gclsRainTab.bFRead Then
@@ -285,6 +289,7 @@ Public Class frmRainflow_Append
         Try
 
             blnIsFlawCheck = True
+            mfMajor = 0
 
             'initialized the stream and reader for the RGT file
             m_fsInput = New System.IO.FileStream((sRGTFile), IO.FileMode.Open, IO.FileAccess.Read)
@@ -299,13 +304,13 @@ Public Class frmRainflow_Append
             End If
 
 
-            If strTitle.ToLower.Substring(0, 4) = "flaw" Then
+            If strTitle.ToLower.StartsWith("flaw") Then
 
                 GetVersion(mfMajor, mfMinor, mfRev, strTitle)
 
-                ' Both parts must hold for the old format. For example, 3.14 returns True, while
-                ' 3.20 and 4.0 return False.
-                If mfMajor <= 3 And mfMinor <= 14 Then
+                ' A major below 3, or major 3 with minor up to 14, is the old format. For example,
+                ' 3.14 returns True, while 3.20 and 4.0 return False.
+                If mfMajor < 3 Or (mfMajor = 3 And mfMinor <= 14) Then
                     blnIsFlawCheck = True
                 Else
                     blnIsFlawCheck = False
