@@ -40,7 +40,7 @@ Public Class frmRainflow_New
     Private Sub Load_history()
         Dim fNewUnits As Single
 
-        Dim ofdTemp As New OpenFileDialog
+        Using ofdTemp As New OpenFileDialog
 
         With ofdTemp
             .CheckFileExists = True
@@ -74,6 +74,7 @@ Public Class frmRainflow_New
                 ' leaves no data loaded.
                 ReDim gclsRainTab.mfPressure(0)
                 ReDim gclsRainTab.msTimeArr(0)
+                cmdRain.Enabled = False
 
                 Call ResetRainVals()
 
@@ -124,6 +125,7 @@ Public Class frmRainflow_New
                 Exit Sub
             End Try
         End With
+        End Using
 
     End Sub
 
