@@ -86,9 +86,9 @@ Public Class frmStresses
 
 		'set cbo to the appropriate selected item
 		If gclsFtgTab.iSectionType = 1 Then
-            ' For pipelines the index is never above 1, which keeps it inside the two-item list.
+            ' For the two-item pipeline lists the index is kept at or below 1, inside the list.
             If optPressure.Checked And miLoadType > 1 Then miLoadType = 1
-            If miLoadType > 1 Then miLoadType = 1
+            If gclsFtgTab.iFlawOrientation = 1 And miLoadType > 1 Then miLoadType = 1
 			' Setting SelectedIndex raises SelectedIndexChanged, which updates the unit labels and
 			' the pipe formulation option.
 			cboLoadType.SelectedIndex = miLoadType
