@@ -440,8 +440,13 @@ Public Class frmStressesFrac
 		' raise further clicks and events before this call ends.
 		If Not mbUserClick Then
 			mbUserClick = True
-			optLocalStress_0.Checked = True
-			If optLocalStress_0.Enabled Then cmdFPLocalStress.Enabled = True
+			If Index = 0 Then
+				optLocalStress_0.Checked = True
+				If optLocalStress_0.Enabled Then cmdFPLocalStress.Enabled = True
+			Else
+				optLocalStress_1.Checked = True
+				If optLocalStress_1.Enabled Then cmdCSLocalStress.Enabled = True
+			End If
 			gclsFracTab.bStressPLoad = False
 			If Not mbFrmLoad Then frmManualStress.ShowDialog()
 			If Not mbCancel Then
@@ -927,7 +932,7 @@ Public Class frmStressesFrac
 		End If
 		If Not mbFrmLoad Then
 			If chkIncludeSS.CheckState = System.Windows.Forms.CheckState.Checked And (chkProofLd.Checked And optProofLdAFTER.Checked) And gclsFracTab.iFlawLocation > 1 Then
-				If CSng(txtProofLoad.Text) >= 0 Then
+				If IsNumeric(txtProofLoad.Text) AndAlso CSng(txtProofLoad.Text) >= 0 Then
 					txtProofLoadTextChanged()
 				End If
 				If txtProofLoad.Enabled = True Then txtProofLoad.Focus()
@@ -949,7 +954,7 @@ Public Class frmStressesFrac
 		End If
 		If Not mbFrmLoad Then 'recalculating
             If (chkProofLd.Checked And optProofLdPRIOR.Checked) Then
-                If CSng(txtProofLoad.Text) >= 0 Then
+                If IsNumeric(txtProofLoad.Text) AndAlso CSng(txtProofLoad.Text) >= 0 Then
                     txtProofLoadTextChanged()
                 Else
                     txtProofLoad.Focus()
@@ -1013,7 +1018,7 @@ Public Class frmStressesFrac
             ' mfBendStress2 on its own satisfies this test, whichever checkbox is set. The Then
             ' branch is empty on purpose: matching any case means there is primary data, so there
             ' is no prompt.
-            If chkCSIntPLoad.CheckState = System.Windows.Forms.CheckState.Checked And optMaxPipeIntP.Checked And CSng(txtMaxLoad.Text) <> 0 _
+            If chkCSIntPLoad.CheckState = System.Windows.Forms.CheckState.Checked And optMaxPipeIntP.Checked And IsNumeric(txtMaxLoad.Text) AndAlso CSng(txtMaxLoad.Text) <> 0 _
                  Or (chkCSIntPLoad.CheckState = System.Windows.Forms.CheckState.Checked And optLocalStress_1.Checked And (mfMemStress1 <> 0 Or mfBendStress1 <> 0) Or mfMemStress2 <> 0 Or mfBendStress2 <> 0) _
                  Or chkFPorCSMech.CheckState = System.Windows.Forms.CheckState.Checked And optAppliedLoad.Checked And gclsFracTab.iSectionType = 1 And gclsFracTab.iFlawOrientation = 1 And mfPressureFrm <> 0 _
                  Or chkFPorCSMech.CheckState = System.Windows.Forms.CheckState.Checked And optAppliedLoad.Checked And (mfPressureFrm <> 0 Or mfAxialFrm <> 0 Or mfMomentFrm <> 0) _
@@ -1223,10 +1228,11 @@ Public Class frmStressesFrac
         End If
         If bCheckLoads Then
             If (fwallthick <> 0) And (fpipeod <> 0) Then
-                ' Hoop stress = P * D / (2t) / 1000, which turns kPa into MPa. Example: 10000 kPa,
+                ' Hoop stress = P * D / (2t), divided by 1000 for SI units to turn kPa into MPa. Example: 10000 kPa,
                 ' D 0.5 and t 0.01 give 250 MPa. For orientation 2 it is halved to 125 MPa
                 ' (axial).
-                fTotStressP = CSng(txtMaxLoad.Text) * (fpipeod / 2) / fwallthick / 1000
+                fTotStressP = CSng(txtMaxLoad.Text) * (fpipeod / 2) / fwallthick
+                If gclsFracTab.iFRACUnits = 0 Then fTotStressP = fTotStressP / 1000
 
                 If gclsFracTab.iFlawOrientation = 2 Then fTotStressP = fTotStressP / 2
             Else
@@ -1306,7 +1312,7 @@ Public Class frmStressesFrac
                 ' psi
                 sUnits = " psi"
             End If
-            If (gbBatchmode = True) Then
+            If (gbBatchmode = False) Then
                 iResponse2 = CShort(MessageBox.Show("The secondary stresses EXCEED the allowable yield strength (" & System.Math.Round(fYieldLimit).ToString & sUnits & ")" & ControlChars.Cr & "And the FlawCheck formulations are only valid for linear elastic fracture mechanics." & ControlChars.Cr & ControlChars.Cr & "Secondary Membrane Stress = " & System.Math.Round(fQm).ToString & sUnits & ControlChars.Cr & "Bending Stress = " & System.Math.Round(fQb).ToString & sUnits & ControlChars.Cr & ControlChars.Cr & "Are these stresses are acceptable?", "Material Yield Limit Warning", MessageBoxButtons.YesNo, MessageBoxIcon.Question))
                 If iResponse2 = System.Windows.Forms.DialogResult.Yes Then
                     bCheckSS = True
@@ -1738,7 +1744,7 @@ Public Class frmStressesFrac
         If optLocalStress_1.Enabled = True Then cmdCSLocalStress.Enabled = True
         cmdFPAppliedStress.Enabled = False
         OptManualStressRad(1)
-        If (optLocalStress_0.Enabled And optLocalStress_0.Checked) Or (optLocalStress_0.Enabled And optLocalStress_1.Checked) Then
+        If (optLocalStress_0.Enabled And optLocalStress_0.Checked) Or (optLocalStress_1.Enabled And optLocalStress_1.Checked) Then
             gclsFracTab.iLoadType = 1
         End If
 
