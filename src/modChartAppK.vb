@@ -332,8 +332,8 @@ Module modChartAppK
 
             'Set Chart Title 
             .Header.Text = "Fatigue Flaw Growth"
-            ' This text is replaced by sChartTitle below, so the Y axis always shows a flaw size.
-            .ChartArea.AxisY.Text = "Fatigue Life [yrs]"
+            ' Time goes on the X axis; sChartTitle below sets the Y axis to a flaw size.
+            .ChartArea.AxisX.Text = "Fatigue Life [yrs]"
 
             If iChart = 1 Then
                 'Depth Chart
