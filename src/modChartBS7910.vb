@@ -635,7 +635,11 @@ Module modChartBS7910
                     .ChartArea.AxisY.AnnoFormatString = "#,###.000"
                     ' Inch axes are not rounded. They are only padded by 0.005 in above the
                     ' converted final size, matching the three decimals shown.
-                    .ChartArea.AxisY.Max = md_aDepth(lPoints) / IN_MM + 0.005   'round up one place - in inch
+                    If miFlawType = 3 Then      '[2a]
+                        .ChartArea.AxisY.Max = 2 * md_aDepth(lPoints) / IN_MM + 0.005   'round up one place - in inch
+                    Else
+                        .ChartArea.AxisY.Max = md_aDepth(lPoints) / IN_MM + 0.005   'round up one place - in inch
+                    End If
                 End If
             ElseIf iChart = 2 Then     '   Flaw Length
                 If miUnits = 0 Then
