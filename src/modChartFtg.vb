@@ -267,9 +267,9 @@ Module modChartFtg
                 ' this rounding of the numeric value set to the min property lines up the tick correctly. not formatting
                 .AnnoFormat = C1.Win.C1Chart.FormatEnum.NumericGeneral
                 .AnnoFormatString = s_AnnoFormat_CGD_Y_min
-                ' For example, in mm a 2c range from 3.456 to 12.7 gives Min 3.46 and Max 13.
-                .Max = Math.Round(dblAxisYR, i_PrecisionMax)
-                .Min = Math.Round(dblAxisYL, i_PrecisionAnno)
+                ' For example, in mm a 2c range from 3.456 to 12.7 gives Min 3.45 and Max 13.
+                .Max = Math.Ceiling(dblAxisYR * 10 ^ i_PrecisionMax) / 10 ^ i_PrecisionMax
+                .Min = Math.Floor(dblAxisYL * 10 ^ i_PrecisionAnno) / 10 ^ i_PrecisionAnno
             End If
         End With
     End Sub
