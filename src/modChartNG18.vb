@@ -364,7 +364,7 @@ Module modChartNG18
         ' is the last time step.
         mlPoints = mfLifeFrac.GetUpperBound(0)
         SetFracNG18Props(chrtNG18, iChart)
-        ' With 20 or fewer steps, lPlotPts comes back as 0 and an empty series is drawn.
+        ' With 20 or fewer steps, every step is plotted.
         GetPlottedPoints(iChart, fXAxisPts, fYAxisPts, lPlotPts)
         '
         '  PLOT NG18 FLAW SIZES
@@ -474,6 +474,7 @@ Module modChartNG18
             ' ****************************************************************
             '     Set the Y-Axis Annotation Labels for Different Measurements
             ' ****************************************************************
+            chrtNG18.ChartArea.AxisY.AutoMax = True
             If iChart = 1 Then
                 With chrtNG18.ChartArea.AxisY
 
@@ -522,7 +523,6 @@ Module modChartNG18
                 .AutoMinor = True
                 .AutoMin = True
                 .AutoOrigin = True
-                .AutoMax = True
                 .Text = sYLabel
             End With
 
@@ -571,7 +571,7 @@ Module modChartNG18
             fScaleIncr = mlPoints / 200
             lPlotPts = 200
         ElseIf mlPoints <= 20 Then
-            Exit Sub
+            lPlotPts = mlPoints
         Else
             lPlotPts = mlPoints
         End If
