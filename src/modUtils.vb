@@ -222,7 +222,7 @@ Module modUtils
             'if we have version 4.20 we would like to get both the minor and the revision numbers
             If sTitle.Trim.Length <= 4 Then ' This is a dot release FlawCheck version
                 fMajor = sTitle.Trim.Substring(0, 1)
-                fMinor = sTitle.Substring(iStrLen - iPos, 1)
+                fMinor = sTitle.Substring(iPos + 1, 1)
             Else ' 'this is a release version, so we would know the minor and the revision numbers
                 fMajor = sTitle.Trim.Substring(0, 1)
                 sTitle = sTitle.Substring(iPos + 1)
@@ -263,7 +263,7 @@ Module modUtils
         'For example if we have ctrCBOCaseSdUnits.text = "WHATEVER"
         'set the combo box index to units to keep it within the 
         'permisible bounds, in this case ctrCBOCaseSdUnits.index = 1: imperial
-        If (sCheck <> "METRIC") Or (sCheck <> "IMPERIAL") Then
+        If (sCheck <> "METRIC") And (sCheck <> "IMPERIAL") Then
             ' Index 0 is metric and 1 imperial; any iUnits other than METRIC selects imperial.
             If (iUnits = METRIC) Then ctrCBO.SelectedIndex = 0 Else ctrCBO.SelectedIndex = 1
 
