@@ -2301,7 +2301,7 @@ EndSub:
                 miMinor = CInt(fMinor)
 
                 'back to 3.14 for older rainflow SPM routine versions
-                If (fMajor <= 3) And (fMinor <= 14) Then
+                If fMajor < 3 Or (fMajor = 3 And fMinor <= 14) Then
                     bRet = True
                 Else
                     bRet = False

@@ -2991,7 +2991,7 @@ Public Class clsTabFtg
 
                 ' access to v 3.14 backward compatibility
 
-                If sngMajor <= 3 And sngMinor <= 14 Then
+                If sngMajor < 3 Or (sngMajor = 3 And sngMinor <= 14) Then
                     bOK = True
                 Else
                     bOK = False

@@ -4430,12 +4430,12 @@ Public Class clsTabRainflow
             sVersion = m_frBinRead.ReadString
 
             If Not String.IsNullOrEmpty(sVersion) Then
-                If sVersion.ToLower.Substring(0, 4) = "flaw" Then
+                If sVersion.ToLower.StartsWith("flaw") Then
                     'this is a new style version tag..
                     'here we extract the version into 2 numbers and compare them to snag a value
                     Call GetVersion(mfMajor, mfMinor, mfRev, sVersion)
                     'needs to read the RGT old way (cull out key info)
-                    If mfMajor <= 3 And mfMinor <= 14 Then
+                    If mfMajor < 3 Or (mfMajor = 3 And mfMinor <= 14) Then
                         SelectRGTRoutine = True
                     Else
                         SelectRGTRoutine = False

@@ -649,10 +649,10 @@ Partial Public Class clsTabReport
                 GetVersion(fMajor, fMinor, fRev, sInputFileLine)
                 miMajor = fMajor
                 miMinor = fMinor
-                ' The old reader is used only when major is at most 3 and minor is at most 14:
+                ' The old reader is used for versions up to 3.14, the minor part counting only at major 3:
                 ' 3.14 uses it, while 4.0 and 3.15 do not. Files whose first line lacks "flaw"
                 ' also use it, with mfVersion left at 1.
-                If fMajor <= 3 And fMinor <= 14 Then
+                If fMajor < 3 Or (fMajor = 3 And fMinor <= 14) Then
                     bOldInput = True
                 Else
                     bOldInput = False

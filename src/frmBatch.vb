@@ -547,7 +547,7 @@ Public Class frmBatch
                 miMajor = fMajor
                 miMinor = fMinor
 
-                If fMajor <= 3 And fMinor <= 14 Then
+                If fMajor < 3 Or (fMajor = 3 And fMinor <= 14) Then
                     'Use old SPM read routine
                     bOldRoutine = True
                 Else
