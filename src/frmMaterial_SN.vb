@@ -754,7 +754,7 @@ Public Class frmMaterial_SN
                 ' Intercept 2 is not kept for user curves. The 11 only fills its column, and
                 ' ReadSNUser discards it on reading.
                 WriteLine(iFile, mvUserBiLinear(DETAIL, iCount), CSng(mvUserBiLinear(SLOPE, iCount)), CSng(mvUserBiLinear(INTERCEPT, iCount)), _
-                        CSng(mvUserBiLinear(SLOPE2, iCount)), 11, CSng(mvUserBiLinear(4, iCount)), CSng(mvUserBiLinear(5, iCount)))
+                        CSng(mvUserBiLinear(SLOPE2, iCount)), 11, CSng(mvUserBiLinear(INTERCEPT2, iCount)), CSng(mvUserBiLinear(CYCLELMT, iCount)))
             Next
 
 
@@ -767,8 +767,8 @@ Public Class frmMaterial_SN
     End Sub
     ''' <summary>
     ''' Rebuilds, from the grid rows, only the user array of the curve form now shown. Grid row 0 is
-    ''' the header, so grid row i goes to column i − 1. Bilinear grid columns 4 and 5 go to indices
-    ''' 4 and 5, the indices SaveUserArr writes them from.
+    ''' the header, so grid row i goes to column i − 1. Bilinear grid columns 4 and 5 go to INTERCEPT2
+    ''' and CYCLELMT, as UpdateGridVals lays out user curves, the indices SaveUserArr writes them from.
     ''' </summary>
     Private Sub GetUserArrValsFromGrid()
         Dim iRowCount As Short
@@ -777,7 +777,7 @@ Public Class frmMaterial_SN
         If mbLinear = True Then
             ReDim mvUserLinear(3, iRowCount - 1)
         Else
-            ReDim mvUserBiLinear(5, iRowCount - 1)
+            ReDim mvUserBiLinear(CYCLELMT, iRowCount - 1)
         End If
 
         For i As Short = 1 To iRowCount
@@ -791,8 +791,8 @@ Public Class frmMaterial_SN
                 mvUserBiLinear(SLOPE, i - 1) = grdSNMtls.Rows(i)(SLOPE)
                 mvUserBiLinear(INTERCEPT, i - 1) = grdSNMtls.Rows(i)(INTERCEPT)
                 mvUserBiLinear(SLOPE2, i - 1) = grdSNMtls.Rows(i)(SLOPE2)
-                mvUserBiLinear(4, i - 1) = grdSNMtls.Rows(i)(4)
-                mvUserBiLinear(5, i - 1) = grdSNMtls.Rows(i)(5)
+                mvUserBiLinear(INTERCEPT2, i - 1) = grdSNMtls.Rows(i)(4)
+                mvUserBiLinear(CYCLELMT, i - 1) = grdSNMtls.Rows(i)(5)
             End If
         Next
     End Sub
