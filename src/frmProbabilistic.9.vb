@@ -530,7 +530,6 @@ Partial Public Class frmProbabilistic
         SetProbResultTabControls()
 
         'Added 10/14/2009
-        'Problem CMVC 40
         If Not mclsData.iAnalysisType = 1 Then
             'Then its NOT Dk solution
             'Added 10/13/2009
@@ -591,8 +590,8 @@ Partial Public Class frmProbabilistic
             ' "#.####" prints no leading zero, so 0.1234 shows as ".1234".
             txtResCOV.Text = fTypeRCOV.ToString("#.####")
 
-            'The array is now (bFoundX = 0) - VBCMVC40
-            'No of Simulations  - VBCMVC46
+            'The array is now (bFoundX = 0)
+            'No of Simulations
             txtNumSimsRun.Text = sSeparateOneTimeInfo(3)
 
             'Added 20091017
