@@ -708,7 +708,6 @@ Public Class frmMaterial_SN
             ' form, so they are copied into the user array before writing.
             If miMethod = 4 Then
                 Call SetUserArrs()
-                Call GetUserArrValsFromGrid()
             End If
 
             'Save user defined materials to file if user clicks OK or Apply
