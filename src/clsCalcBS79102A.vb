@@ -1149,7 +1149,8 @@ Partial Public Class clsCalcBS79102A
         ReDim md_cLength(10)
         ReDim gd_aDepth(10)
         ReDim mf_cFracResCrit(1, 10), mf_atFracResCrit(1, 10), mf_aFracResCrit(1, 10)
-        ReDim Preserve msCaseName(1)
+        ' One name a node: OptGeoCritical_TE names node lFracLoop.
+        ReDim Preserve msCaseName(miNodeCount)
         fMaxMemCrit = mfMaxMembrane
         fMaxBendCrit = mfMaxBending
         ' Starting at 1 and adding 1 per level makes slot mfCnt - 1 equal to the stress-level

@@ -130,6 +130,8 @@ Public Class clsCalcProb
         ReDim gdCOVArrCumProb(miFTGCOVNumBins, miFTGCOVBinDiv)
         ReDim mdarrFTGStat(mlFTGBinDiv, 4)
         ReDim gdarrFTGCumProb(1, mlFTGBinDiv)
+        ReDim marrdLenBin(1, 100)
+        ReDim marrdDepthBin(1, 100)
         mfMaxLife = 0.0
         mfMaxLifeOrig = 0.0
         If mbFirstRun = True Then
@@ -817,11 +819,11 @@ Public Class clsCalcProb
                 dProbOfFail = dProbOfFail - (dProbOfFail Mod 1 + 0.000000001)
             End If
 
-            ' This is the binomial variance over the current block's count, and the relative error
+            ' This is the binomial variance over all simulations run so far, and the relative error
             ' is its square root divided by p. Example: p = 0.01 over 5000 runs gives 0.1407, and
             ' the upper bound adds 1.96 x 0.001407 to give 0.01276. With p = 0 the error is 0/0,
             ' NaN, which never passes the tolerance test.
-            ddiffquad = (1 - dProbOfFail) * dProbOfFail / mlFullSimCnt
+            ddiffquad = (1 - dProbOfFail) * dProbOfFail / i
             dStdError = ddiffquad ^ 0.5 / dProbOfFail
 
             '2:  call it done if we reach the target COV or if gbStop = true
@@ -1336,8 +1338,7 @@ Public Class clsCalcProb
     ''' <summary>
     ''' Half of the uniform draws land in the first mfDistShift fraction of the range, and the other
     ''' half land in the rest. Example: for 0 to 10 with shift 0.2, a draw of 0.25 gives 1 and a
-    ''' draw of 0.75 gives 6. mfDistShift must be below 1 and fMaxB above fMinA, or the weight
-    ''' factor divides by zero.
+    ''' draw of 0.75 gives 6.
     ''' </summary>
     Protected Function UniformSample(ByVal fMinA As Double, ByVal fMaxB As Double) As Double
         Dim clsRand As New clsRndNumGen
@@ -1357,7 +1358,8 @@ Public Class clsCalcProb
             dReturnNum = fMinA + (mfDistShift * (fMaxB - fMinA)) + (2 * (dRandNum - 0.5) * (1 - mfDistShift) * (fMaxB - fMinA))
         End If
 
-        marrWeightTotal(iNum) = marrWeightTotal(iNum) * (1 / (2 * (1 - mfDistShift) * (fMaxB - fMinA)))
+        ' The weight is the uniform density over the sampling density of the half drawn from.
+        marrWeightTotal(iNum) = marrWeightTotal(iNum) * If(dRandNum <= 0.5, 2 * mfDistShift, 2 * (1 - mfDistShift))
 
         Return dReturnNum
     End Function

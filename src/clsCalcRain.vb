@@ -521,7 +521,7 @@ ErrorHandler:
     lCounter = 1															' inititalize counter
     lLimit = lNPts
     ReDim Preserve fReorderLoad(lLimit + 2)                                       ' create temporary array to store sorted values in
-    If mbRGMFile = False Then ReDim Preserve sOrder_Time(lLimit + 2)
+    ReDim Preserve sOrder_Time(lLimit + 2)
     ' Rotate the history so it starts at the maximum: points lPMax to lNPts, then 1 to lPMax, so
     ' the maximum appears at both ends. With points 3,7,2,5 and the maximum at index 2 this gives
     ' 7,2,5,3,7.
@@ -741,6 +741,7 @@ ErrorHandler:
 
     ' The mean load is the plain average of the range means, not weighted by range: means 3.5 and
     ' 4.5 give 4. With no ranges a message is shown, in batch mode too, and False is returned.
+    mfNewMeanPressure = 0
     For lX As Integer = 1 To mlRgCount
       mfNewMeanPressure += CType(fXmean(lX), Single)
     Next
@@ -840,6 +841,7 @@ ErrorHandler:
     mlRgCount = iRng + mlRgCount    'Reset range count
     ' Total time is the stored history plus the appended one.
     mfTotalTime = mfOldTime + mfNewTime   'Calc Total time
+    mfMeanLoad = 0
     For lX As Integer = 1 To mlRgCount
       mfMeanLoad = mfMeanLoad + mf_alXmean(lX)
     Next

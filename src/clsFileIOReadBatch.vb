@@ -603,7 +603,7 @@ EndSub:
     ''' and 1 with a plate width. Yield strength and percent of yield apply to both.
     ''' </summary>
     Private Function BatchLoadChkSSI(ByVal fLineCnt As Single) As Boolean
-        Dim bRet As Boolean = False
+        Dim bRet As Boolean = True
         Dim sErrMsg As String
         Dim fLowVal As Single
         Dim fMaxVal As Single
@@ -712,7 +712,6 @@ EndSub:
             sErrMsg = "Column " & fLineCnt & ", Row 15 - Percent of Yield Error."
             If CheckBatchVars(sErrMsg, gutLOADBatch(i).fFrac, 0, 100) <> "" Then Exit Function
         End If
-        bRet = True
 
         'FILENAME CHECK MOVED TO FRONT OF SUBROUTINE
         BatchLoadChkSSI = bRet
@@ -1879,6 +1878,8 @@ EndSub:
             End If
 
         ElseIf gutBatch(i).fLength > 0.6 * gutBatch(i).fDiameter Then
+            bRet = False
+            strFlawLength = " Columns L and M"
             If gclsBatch.miBatchRun = 0 Then
                 MessageBox.Show("Error Number " & CStr(Err.Number) & " Line " & fLnCnt + 1 _
                 & "," & strFlawLength & " - Geometry Limit Error.", "Error", _
@@ -1916,6 +1917,7 @@ EndSub:
                 'Geometry Limit check.  Bending stress MUST be present as a result of pressure
                 'or the analysis will be invalid.
                 If gutBatch(i).fPriBend = 0 Then
+                    BatchChk6 = False
                     If gclsBatch.miBatchRun = 0 Then
                         If gutBatch(i).iFormulation = 3 Then
                             MessageBox.Show("Line " & fLineCnt + 1 & " , Colunm AN - NG18 Failure Analysis Pressure Error.", "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -1932,6 +1934,7 @@ EndSub:
 
                     'Geometry limit check.  Pm MUST be > Pi for same reason as above.
                 ElseIf gutBatch(i).fPriBend >= gutBatch(i).fPriMem Then
+                    BatchChk6 = False
                     If gclsBatch.miBatchRun = 0 Then
                         MessageBox.Show("Line " & fLineCnt + 1 & "  Colunm AN - NG18 Failure Analysis Pressure Error. " & vbCrLf & _
                                 "Failure Pressure > Critical Depth Pressure - Failure would be immediate!", "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -1941,7 +1944,7 @@ EndSub:
                 End If
                 ' Leaving here means the secondary stress and SCF checks below do not run for
                 ' NG-18 pressure cases.
-                Return True
+                Return BatchChk6
             ElseIf BatchChk6 Then
                 sErrMsg = "Line " & fLineCnt + 1 & ", Column AN - Bending Stress Error."
                 If CheckBatchVars(sErrMsg, gutBatch(i).fPriBend, dLmts(1, 16), dLmts(2, 16)) <> "" Then BatchChk6 = False

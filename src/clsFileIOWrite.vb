@@ -59,8 +59,9 @@ Partial Public Class clsFileIOWrite
                 MessageBoxIcon.Error)
             MessageBox.Show(Err.Description)
         Finally
-            swWriter.Close()
-            fsOutput.Close()
+            ' A file that could not be opened leaves the writers unset on a first save.
+            If swWriter IsNot Nothing Then swWriter.Close()
+            If fsOutput IsNot Nothing Then fsOutput.Close()
         End Try
     End Sub
 
@@ -212,8 +213,9 @@ Partial Public Class clsFileIOWrite
                 "File Save Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Return False
         Finally
-            bwOutput.Close()
-            fsOutput.Close()
+            ' A file that could not be opened leaves the writers unset on a first save.
+            If bwOutput IsNot Nothing Then bwOutput.Close()
+            If fsOutput IsNot Nothing Then fsOutput.Close()
         End Try
     End Function
 

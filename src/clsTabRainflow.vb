@@ -1807,7 +1807,7 @@ Public Class clsTabRainflow
         Dim iEndPoints As Long
         Dim SeriesList As C1.Win.C1Chart.ChartDataSeriesCollection
         Dim pts() As System.Drawing.PointF
-        Dim i As Short
+        Dim i As Integer
         Dim l As Long
 
         ' Set up chart.
@@ -2285,11 +2285,11 @@ Public Class clsTabRainflow
                     Dim iFreqSum As Integer
                     Try
                         If iRainChart = 0 Then
-                            bReset = False
                             ' Set the small freqs to 0, for they are not accounted for in the loop above, 
-                            .lblRainSmallCycle.Text = CStr(lRgCount - mfFreq(0) - fPlotCycle)
                             If bReset = True Then
                                 .lblRainSmallCycle.Text = CStr(lRgCount - fPlotCycle)
+                            Else
+                                .lblRainSmallCycle.Text = CStr(lRgCount - mfFreq(0) - fPlotCycle)
                             End If
                         ElseIf iRainChart = 2 Then
                             iFreqSum = RainAddFreqs(mfPTFreq)
@@ -2300,6 +2300,8 @@ Public Class clsTabRainflow
                         End If
                         Exit Do
                     Catch
+                        ' A second failure leaves the label as it is instead of trying again.
+                        If bReset Then Exit Do
                         bReset = True
                     End Try
                 End With

@@ -232,9 +232,9 @@ Public Class frmFinalResultsGraph
                 .SetHistYAxis(chrtFinal, mfPlotCycle, mlBinScroll)
             ElseIf miRainChart = 1 Then 'Load History
                 ChartResults(3S)
+                mlBinScroll = 1
                 .SmallBins(.fDBIN, chrtFinal)
                 .SetHistYAxis(chrtFinal, mfPlotCycle, mlBinScroll)
-                mlBinScroll = 1
             ElseIf miRainChart = 3 Then 'l-ratio 3D Chart
                 ' The scroll and Y controls do not apply to the 3D chart, and the refresh button's
                 ' click becomes Reset View.
@@ -2679,6 +2679,7 @@ Public Class frmFinalResultsGraph
                 Dim s As String = gclsReportTab.sRptCgdFile
                 s = s.Substring(0, s.Length - 5)
                 s = s & miStressInd.ToString() & ".cgd"
+                gclsReportTab.sRptCgdFile = s
 
                 LoadFTG()
 

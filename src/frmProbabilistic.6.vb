@@ -387,7 +387,9 @@ Partial Public Class frmProbabilistic
         eventSender = EventSenderTB
     End Sub
 
-    Private Sub fraParam_Embed_EnabledChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles fraParam_Embed.EnabledChanged
+    ' Not wired to fraParam_Embed: that frame only follows fraEmbed, whose handler already counts
+    ' the parameter.
+    Private Sub fraParam_Embed_EnabledChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
         If Me.fraEmbed.Enabled Then
             If Me.radProb_Embed.Checked = True Then
                 mclsData.iProbParamCnt = mclsData.iProbParamCnt + 1

@@ -38,13 +38,13 @@ Public Class frmSCF
 
         Me.Close()
 
-        ' The fracture flag is cleared only on index 2. The fatigue flag is always cleared.
+        ' Only the open tab's flag is cleared: the fracture flag on index 2, else the fatigue flag.
         If frmMain.tabFlawCheck.SelectedIndex = 2 Then 'Frac tab
             gclsFracTab.bFracSCF = 0
         End If
 
         gbCancel = True
-        gclsFtgTab.bFtgSCF = 0
+        If frmMain.tabFlawCheck.SelectedIndex <> 2 Then gclsFtgTab.bFtgSCF = 0
 
     End Sub
 

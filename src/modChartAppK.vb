@@ -587,10 +587,8 @@ Module modChartAppK
 
             series(0).LineStyle.Color = Color.Red
 
-            ' After this assignment the status test is always true. The style then depends only on
-            ' giFracForm and on mfCnt differing from the upper index of md_aDepth.
-            msFracStatus = "acceptable"
-            If giFracForm <> 5 And msFracStatus.ToUpper = "ACCEPTABLE" And mfCnt - 1 <> md_aDepth.GetUpperBound(0) - 1 Then
+            ' The status is the one SetAppKVarsFtg stored from the caller.
+            If giFracForm <> 5 And UCase(msFracStatus) = "ACCEPTABLE" And mfCnt - 1 <> md_aDepth.GetUpperBound(0) - 1 Then
                 'One point on line [X-Axis] & Depth [Y-Axis]
                 'Set style to be acceptable case or pipe WILL NOT FAIL (dashed line)
                 series(0).LineStyle.Pattern = LinePatternEnum.Dot

@@ -251,8 +251,8 @@ Public Class FatigueTests
     End Sub
 
     ''' <summary>
-    ''' F7: factors typed through the options switch on the fatigue SCFs only, and a pressure
-    ''' test of range 0 is refused by the run.
+    ''' F7: factors typed through the options switch on the fatigue SCFs only (cancelling the
+    ''' fracture tab's SCFs keeps them), and a pressure test of range 0 is refused by the run.
     ''' </summary>
     <Fact>
     Public Sub OptionsSetSCFsAndTheRunRefusesAnEmptyPressureTest()
@@ -277,6 +277,13 @@ Public Class FatigueTests
                End Sub)
         Ui.Run(Sub() Ui.Main.cmdFtgRun.PerformClick())
         Assert.Equal({"Please enter missing Pressure Test data"}, Ui.Messages)
+        ' The SCF dialog cancelled from the fracture options leaves the fatigue factors on.
+        FractureTests.PlateCase("100")
+        Ui.Run(Sub() Ui.Main.cmdFracOpts.PerformClick(),
+               OnForm(Of frmFracOpts)(Sub(f) GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(f.chkSCF, {EventArgs.Empty})),
+               OnForm(Of frmSCF)(Sub(f) f.cmdCancel.PerformClick()),
+               OnForm(Of frmFracOpts)(Sub(f) f.cmdCancel.PerformClick()))
+        Ui.Run(Sub() Assert.True(modGlobalVars.gclsFtgTab.bFtgSCF))
     End Sub
 
     ''' <summary>F10-F11: depth and length charts of a run, saved as JPEG; printing goes to the stand-in.</summary>

@@ -157,7 +157,7 @@ Public Class RainflowTests
         Return String.Join(" ", Enumerable.Range(0, s.Length).Select(Function(i) s.X(i) & ":" & s.Y(i)))
     End Function
 
-    ''' <summary>R7: scrolling, a new bin size, the load history (its own points only) and the 3-D range/mean chart.</summary>
+    ''' <summary>R7: scrolling, a new bin size, the load history (its own points only, a long one too) and the 3-D range/mean chart.</summary>
     <Fact>
     Public Sub ChartKindsBinsScrollAnd3D()
         CountNew(History())
@@ -178,6 +178,16 @@ Public Class RainflowTests
                    Assert.False(m.chrtRainTab.Visible)
                    Assert.Equal("1", m.txtRainYAxis.Text)
                    m.cboRainChart.SelectedIndex = 0
+               End Sub)
+        Assert.Empty(Ui.Messages)
+        ' A history of 33000 turning points, more than a Short counts, is drawn too.
+        Dim csv = Path.Combine(Folder("long"), "long.csv")
+        File.WriteAllText(csv, "Pressure history" & vbCrLf & "1/1/2010 0:00,1000" & vbCrLf & "1/1/2010 0:00,5000" & vbCrLf & "33000" & vbCrLf &
+                          String.Concat(Enumerable.Range(0, 33000).Select(Function(i) New Date(2010, 1, 1).AddMinutes(i).ToString("M/d/yyyy H:mm", Globalization.CultureInfo.InvariantCulture) & "," & (1000 + 4000 * (i Mod 2)) & vbCrLf)))
+        CountNew(csv)
+        Ui.Run(Sub()
+                   Ui.Main.cboRainChart.SelectedIndex = 3
+                   Ui.Main.cboRainChart.SelectedIndex = 0
                End Sub)
         Assert.Empty(Ui.Messages)
     End Sub
@@ -246,7 +256,10 @@ Public Class RainflowTests
         File.Delete(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "FCGeoDefaults.txt"))
     End Sub
 
-    ''' <summary>Saving over an .rgm (the dialog asks first) replaces it, not adds a second record.</summary>
+    ''' <summary>
+    ''' Saving over an .rgm (the dialog asks first) replaces it, not adds a second record; an .rgt
+    ''' that cannot be opened is reported.
+    ''' </summary>
     <Fact>
     Public Sub SavingAnRgmAgainReplacesIt()
         Dim rgm = Path.Combine(Folder("rgm"), "p.rgm")
@@ -257,7 +270,10 @@ Public Class RainflowTests
                    Dim once = New FileInfo(rgm).Length
                    Assert.True(w.SaveRGMFile(rgm))
                    Assert.Equal(once, New FileInfo(rgm).Length)
+                   ' A first save that cannot open its file says so and returns False.
+                   Assert.False(New clsFileIOWrite().SaveRGTFile(Path.Combine(Path.GetDirectoryName(rgm), "none", "p.rgt")))
                End Sub)
+        Assert.Contains(Ui.Messages, Function(m) m.Contains("save the rgt file"))
     End Sub
 
     ''' <summary>A second day of pressure history, after the example.</summary>

@@ -105,7 +105,10 @@ Public Class ReportTests
         Return Path.Combine(dir, "s.sna")
     End Function
 
-    ''' <summary>P4: the growth chart of a .cgd the user picks, and the damage chart after a .sna.</summary>
+    ''' <summary>
+    ''' P4: the growth chart of a .cgd the user picks, and the damage chart after a .sna; a run of
+    ''' several stress cases charts the case picked.
+    ''' </summary>
     <Fact>
     Public Sub FatigueChartsAreAdded()
         Dim dir = RainflowTests.Folder("rptftgchart")
@@ -121,6 +124,31 @@ Public Class ReportTests
         Assert.Empty(Ui.Messages)
         Assert.Equal(2, points.Count)
         Assert.All(points, Sub(n) Assert.True(n > 1))
+
+        ' Two stress cases from a file (transfer functions 3 and 4): each case picked shows its own .cgd.
+        FatigueTests.PlateCase(dir)
+        Dim sf = Path.Combine(dir, "cases.txt")
+        File.WriteAllText(sf, """Case A"",0,0,3,0,0,0" & vbCrLf & """Case B"",0,0,4,0,0,0" & vbCrLf)
+        Ui.Run(Sub() Ui.Main.cmdFtgStresses.PerformClick(),
+               OnForm(Of frmStresses)(Sub(f)
+                                          f.OptFileReadStresses.Checked = True
+                                          f.cmdStressFile.PerformClick()
+                                      End Sub), OnFileDialog(sf),
+               OnForm(Of frmStresses)(Sub(f) f.CmdOK.PerformClick()))
+        Ui.Run(Sub() Ui.Main.cmdFtgRun.PerformClick(), OnMessage("view and chart each case", "No"), OnFileDialog(Path.Combine(dir, "cases.ftg")))
+        Report(Function(m) m.cmdSumFtg, OnFileDialog(Path.Combine(dir, "cases.ftg")))
+        Dim lives As New List(Of Single)
+        Report(Function(m) m.cmdSumFtgChrt, OnFileDialog(Path.Combine(dir, "cases1.cgd")),
+               OnForm(Of frmFinalResultsGraph)(Sub(f)
+                                                   For Each i In {0, 1}
+                                                       f.cboMultiStress.SelectedIndex = i
+                                                       Dim s = f.chrtFinal.ChartGroups(0).ChartData.SeriesList(0)
+                                                       lives.Add(s.X(s.Length - 1))
+                                                   Next
+                                                   f.Close()
+                                               End Sub))
+        Assert.Empty(Ui.Messages)
+        Assert.True(lives(1) < lives(0) * 0.6, String.Join(" ", lives))
     End Sub
 
     ''' <summary>P5: the run details and both result tables of a .fr1 (Lr 0.845 of the plate case).</summary>
