@@ -876,7 +876,8 @@ EndSub:
             'VARIABLE LIMTS AS A FUNCTION OF OUTPUT BOUND TYPE
             Dim ind As Integer = miFrac - 1
             dBLmts(1, 7) = 0.0 ' {$s8}	                'OUTPUT I + BOUND
-            dBLmts(1, 10) = 1.0E-50 ' {$s8}        'OUTPUT I - BOUND
+            ' CheckBatchVars compares as Single, so the least positive Single keeps a C of 0 out.
+            dBLmts(1, 10) = Single.Epsilon ' {$s8}        'OUTPUT I - BOUND
             dBLmts(1, 11) = 1#  '{$s9}        'OUTPUT %I+BOUND
             dBLmts(1, 22) = 0  '{$s23}
 
@@ -2326,9 +2327,10 @@ EndSub:
         Catch ex As Exception
             MessageBox.Show("Error in spectrum file load.", "Error in File Load", MessageBoxButtons.OK, MessageBoxIcon.Warning)
             MessageBox.Show(ex.Message)
-            ' On failure the function returns False and mbFRead is False; callers test mbFRead
-            ' before reading, so no read follows.
+            ' On failure the function returns False and both read flags are False; callers test
+            ' mbFRead before reading, so no read follows, and gclsFtgTab.mbFRead after it.
             mbFRead = False
+            gclsFtgTab.mbFRead = False
             Exit Function
         Finally
             FileClose(fNum)

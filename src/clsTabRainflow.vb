@@ -1692,8 +1692,8 @@ Public Class clsTabRainflow
 
     End Sub
     ''' <summary>
-    ''' Y values come from mfMaxMinHistory entries 1 to n, placed in points 0 to n - 1. The Y label
-    ''' is set only for kPa, psi and MPa.
+    ''' Y values come from mfMaxMinHistory entries 1 to n, placed in points 0 to n - 1 at X 1 to n.
+    ''' The Y label is set only for kPa, psi and MPa.
     ''' </summary>
     Public Sub ChartRainPressRGM()
         'Used to chart RGM loading as peak valley only
@@ -1781,6 +1781,7 @@ Public Class clsTabRainflow
         For iTimeIdx = 1 To iEndPoints
             'V4.19.01 - changed time arr to array created at load for proper time for plot and re-plot
             lOldDate = lOldDate + mfMaxMinHistory(iTimeIdx)
+            pts(iTimeIdx - 1).X = iTimeIdx
             pts(iTimeIdx - 1).Y = mfMaxMinHistory(iTimeIdx)
 
         Next iTimeIdx
@@ -4057,12 +4058,12 @@ Public Class clsTabRainflow
 
                 Dim objSaveFile As New clsFileIOWrite ' create a file object dealing with file wrt
 
-                ' And binds tighter than Or, so ".rgt" is written in every case except a viewed
-                ' RGM file, which is written back as ".rgm".
-                If bNewRain = True Or bNewRain = False And bRGMFile = False Then
+                ' ".rgt" is written for per-cycle data; RGM data, viewed or appended, is written
+                ' back as ".rgm".
+                If bRGMFile = False Then
                     sSaveMsg = msRgmFile & ".rgt"
                     bMDub = objSaveFile.SaveRGTFile(sSaveMsg, 0)
-                ElseIf bNewRain = False And bRGMFile = True Then ' new code for viewing/not new rainchart..
+                ElseIf bRGMFile = True Then ' new code for viewing/not new rainchart..
                     sSaveMsg = msRgmFile & ".rgm"
                     bMDub = objSaveFile.SaveRGMFile(sSaveMsg)
                 End If
@@ -4232,11 +4233,11 @@ Public Class clsTabRainflow
                 If sFile = "RGM" Then
                     Call SetRainLoadOpts(iExistLoad)
                     ' For an RGM view the X axis starts from range bin 2.
+                    lBinScroll = 2
                     Call SetHistXAxis(mfPrange(2), frmMain.chrtRainTab, lBinScroll)
                     If frmMain.txtRainBinRange.Text <> "" Then
                         Call SetHistYAxis(frmMain.chrtRainTab, mfPlotCycle, lBinScroll)
                     End If
-                    lBinScroll = 2
 
                     Call LblBinSize(1)
                 End If
@@ -4423,6 +4424,7 @@ Public Class clsTabRainflow
     Public Function SelectRGTRoutine(ByVal sRGTFile As String) As Boolean
         Try
             SelectRGTRoutine = True
+            mfMajor = 0
             m_fsInput = New System.IO.FileStream(sRGTFile, IO.FileMode.Open, IO.FileAccess.Read)
             m_frBinRead = New System.IO.BinaryReader(m_fsInput)
 

@@ -1959,15 +1959,15 @@ Public Class frmFinalResultsGraph
         iIndex = InStr(1, vDummy, "=", CompareMethod.Text)
         iLen = Len(vDummy)
         s = CStr(vDummy)        'Get just the number after the '=' char.
-        ' Substring(iLen - iIndex) keeps the last iIndex characters, iIndex being the 1-based
-        ' position of "=". "D = 914" keeps "914".
-        vDummy = s.Trim.Substring(iLen - iIndex)
+        ' Substring(iIndex) keeps the text after "=", iIndex being its 1-based position:
+        ' "Pipe Diameter = 914.4" keeps " 914.4".
+        vDummy = s.Trim.Substring(iIndex)
         mfPipeD = CSng(vDummy)
         Input(iFNum, vDummy)
         iIndex = InStr(1, vDummy, "=", CompareMethod.Text)
         iLen = Len(vDummy)
         s = CStr(vDummy)        'Get just the number after the '=' char.
-        vDummy = s.Trim.Substring(iLen - iIndex)
+        vDummy = s.Trim.Substring(iIndex)
         mfWallT = CSng(vDummy)
     End Sub
 
@@ -1985,13 +1985,13 @@ Public Class frmFinalResultsGraph
         iIndex = InStr(1, vDummy, "=", CompareMethod.Text)
         iLen = Len(vDummy)
         sDummy = CStr(vDummy)
-        vDummy = sDummy.Trim.Substring(iLen - iIndex) 'Get just the number after the '=' char.
+        vDummy = sDummy.Trim.Substring(iIndex) 'Get just the number after the '=' char.
         gclsFracTab.mf_aDepthFrac(1) = CSng(vDummy)
         Input(iFNum, vDummy)
         iIndex = InStr(1, vDummy, "=", CompareMethod.Text)
         iLen = Len(vDummy)
         sDummy = CStr(vDummy)
-        vDummy = sDummy.Trim.Substring(iLen - iIndex) 'Get just the number after the '=' char.
+        vDummy = sDummy.Trim.Substring(iIndex) 'Get just the number after the '=' char.
         gclsFracTab.mf_cLenFrac(1) = CSng(vDummy)
         Input(iFNum, vDummy)
     End Sub
@@ -2241,7 +2241,7 @@ Public Class frmFinalResultsGraph
             Next
         Else ' Reads Dependant fracture diminsions for the first 3 lines
             Input(iFNum, vDummy) : iIndex = InStr(1, vDummy, "=", CompareMethod.Text)
-            iLen = Len(vDummy) : sDummy = CStr(vDummy) : vDummy = sDummy.Trim.Substring(iLen - iIndex)
+            iLen = Len(vDummy) : sDummy = CStr(vDummy) : vDummy = sDummy.Trim.Substring(iIndex)
             fDependPress = CSng(vDummy) : Input(iFNum, vDummy)
             iIndex = InStr(1, vDummy, "than", CompareMethod.Text) : iLen = Len(vDummy)
             sDummy = CStr(vDummy) : vDummy = sDummy.Trim.Substring(iLen - (iIndex + 4))

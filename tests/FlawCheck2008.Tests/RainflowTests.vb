@@ -336,6 +336,50 @@ Public Class RainflowTests
         Assert.Equal(0, modGlobalVars.gclsRainTab.mfPressure.Length - 1)
     End Sub
 
+    ''' <summary>An .rgm of the older layout (no title): three turning points and four counted ranges.</summary>
+    Friend Shared Function OldRgm(ByVal dir As String) As String
+        Dim f = Path.Combine(dir, "old.rgm")
+        Dim n = FreeFile()
+        FileOpen(n, f, OpenMode.Binary, OpenAccess.Write)
+        FilePut(n, 5000.0F) : FilePut(n, 2800.0F) : FilePut(n, 4000.0F) : FilePut(n, "kPa") : FilePut(n, 1.0F)
+        FilePut(n, CByte(3)) : FilePut(n, "old") : FilePut(n, CShort(0))
+        FilePut(n, 4) : FilePut(n, New Single() {0, 2000, 3500, 4000, 3600}) : FilePut(n, New Single() {0, 3000, 3250, 3000, 2700})
+        FilePut(n, 3) : FilePut(n, New String() {"", "1/1/2010 0:00", "1/1/2010 9:00", "1/1/2010 12:00"}) : FilePut(n, New Single() {0, 1000, 5000, 1000})
+        FileClose(n)
+        Return f
+    End Function
+
+    ''' <summary>
+    ''' R4, R7 and R8 on an older .rgm, viewed before any chart has scrolled and after a reset that
+    ''' follows a version 5 file: it is read by its own reader, its history is charted point by
+    ''' point and it is saved back as an .rgm with its spectrum.
+    ''' </summary>
+    <Fact>
+    Public Sub OlderRgmIsViewedChartedAndSavedBack()
+        Dim dir = Folder("oldrgm")
+        CountNew(History())
+        SaveCount(dir, "p")
+        Ui.Run(Sub() Ui.Main.cmdRainOpenExist.PerformClick(), OnFileDialog(Path.Combine(dir, "p.rgt")))
+        ' No chart has scrolled yet, as at start.
+        Ui.Run(Sub()
+                   Ui.Main.cmdRainReset.PerformClick()
+                   modGlobalVars.gclsRainTab.lBinScroll = 0
+                   Ui.Main.cmdRainOpenExist.PerformClick()
+               End Sub, OnFileDialog(OldRgm(dir)))
+        Assert.Empty(Ui.Messages)
+        Ui.Run(Sub()
+                   Assert.Equal("4", Ui.Main.lblRainNumCycles.Text)
+                   Assert.True(Ui.Main.cmdRainSummary.Enabled)
+                   Ui.Main.cboRainChart.SelectedIndex = 1
+                   Assert.Equal("1:1000 2:5000 3:1000", Bars(Ui.Main))
+                   Ui.Main.cboRainChart.SelectedIndex = 0
+               End Sub)
+        Ui.Run(Sub() Ui.Main.cmdRainSave.PerformClick(), OnFileDialog(Path.Combine(dir, "again")))
+        Assert.Empty(Ui.Messages)
+        Assert.True(File.Exists(Path.Combine(dir, "again.rgm")))
+        Assert.True(File.Exists(Path.Combine(dir, "again.spm")))
+    End Sub
+
     <Fact>
     Public Sub SaveWritesRangeAndSpectrumFilesThatOpenAgain()
         Dim dir = Folder("save")
